@@ -38,7 +38,7 @@ Public Class FormPrincipal
         ' The project folder is made only once per form. Later pages reuse it, so a new project
         ' needs a fresh form.
         If TemporalFolder = Nothing Then
-            TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & "\", "Proyecto")
+            TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
             MFS.FolderCreate(TemporalFolder)
             Dim servidorDir As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
             LabelDireccionProyecto.Text = servidorDir.Path
@@ -117,7 +117,7 @@ Public Class FormPrincipal
             MFS.FolderCreate(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered")
         End If
         If TemporalFolder = Nothing Then
-            TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & "\", "Proyecto")
+            TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
             MFS.FolderCreate(TemporalFolder)
             Dim servidorDir As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
             LabelDireccionProyecto.Text = servidorDir.Path
@@ -291,7 +291,7 @@ Public Class FormPrincipal
                 ' Opening the project folder before any page exists creates an empty project
                 ' folder first.
                 If TemporalFolder = Nothing Then
-                    TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & "\", "Proyecto")
+                    TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
                     MFS.FolderCreate(TemporalFolder)
 
                     lngMe = Me.Handle

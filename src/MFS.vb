@@ -63,7 +63,7 @@ Module MFS
 
     Private Const Cero As Integer = 0
     Private Const Uno As Integer = 1
-    Private Const ContraBarra As String = "\"
+    Private ReadOnly ContraBarra As String = IO.Path.DirectorySeparatorChar
 
     ''' <summary>
     ''' Members not handled by name in SpecialDirectory reach WScript.Shell.SpecialFolders as
