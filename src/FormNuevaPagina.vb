@@ -905,12 +905,13 @@ Public Class FormNuevaPagina
     End Sub
 
     ''' <summary>
-    ''' Hide ends the ShowDialog call in TraetePagina with SeCancelo still False, so the page is
+    ''' Setting DialogResult hides the form and ends the ShowDialog call in TraetePagina with
+    ''' SeCancelo still False, so the page is
     ''' returned. The form and its controls stay alive, which keeps SubImagen.Image readable.
     ''' </summary>
     Private Sub GuardarPaginaProyecto_Click(sender As Object, e As EventArgs) Handles GuardarPaginaProyecto.Click
         On Error Resume Next
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub AgregarFotos_Click(sender As Object, e As EventArgs) Handles AgregarFotos.Click
@@ -1055,11 +1056,12 @@ Public Class FormNuevaPagina
 
     ''' <summary>
     ''' Setting SeCancelo makes TraetePagina return False and leave the caller's image untouched.
-    ''' Hide then ends the modal loop.
+    ''' Setting DialogResult then hides the form and ends the modal loop; Hide alone leaves the
+    ''' main window disabled under Mono.
     ''' </summary>
     Private Sub Cancelar_Click(sender As Object, e As EventArgs) Handles Cancelar.Click
         SeCancelo = True
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub CambiarColor_Click(sender As Object, e As EventArgs) Handles CambiarColor.Click
