@@ -7,9 +7,11 @@ Module BatchShell
     Public Function Shell(PathName As String, Optional Style As AppWinStyle = AppWinStyle.MinimizedFocus, Optional Wait As Boolean = False, Optional Timeout As Integer = -1) As Integer
         Dim Extension As String = LCase(IO.Path.GetExtension(PathName))
         If Extension <> ".bat" And Extension <> ".cmd" Then Return Interaction.Shell(PathName, Style, Wait, Timeout)
+        Dim Proceso As Integer = 0
         For Each Linea As String In IO.File.ReadAllLines(PathName)
-            If Linea.Trim() <> "" And LCase(Linea.Trim()) <> "@echo off" Then Shell = Interaction.Shell(Linea, Style, Wait, Timeout)
+            If Linea.Trim() <> "" And LCase(Linea.Trim()) <> "@echo off" Then Proceso = Interaction.Shell(Linea, Style, Wait, Timeout)
         Next
+        Return Proceso
     End Function
 
 End Module

@@ -1,17 +1,24 @@
 Public Class ArranqueTests
     Inherits Usuario
 
+    ''' <summary>
+    ''' Runs on a thread of its own, as the program's message loop would end the loop of the
+    ''' thread it runs on.
+    ''' </summary>
     <Fact>
     Sub ElProgramaAbreLaVentanaPrincipalYTerminaAlCerrarla()
         Dim Inicial As Form = Nothing, Abierta As Form = Nothing
-        Responder(Sub(Ventana) Inicial = Ventana,
-                  Sub(Ventana)
-                      Abierta = Ventana
-                      Ventana.Close()
-                  End Sub)
-        Dim Programa As New Global.Photo_Ordered.My.MyApplication
-        Programa.Run({})
-        Assert.IsType(Of Form1)(Inicial)
+        Dim Programa As New Threading.Thread(
+            Sub()
+                Responder(Sub(Ventana)
+                              Abierta = Ventana
+                              Inicial = Application.OpenForms.OfType(Of Form1).Single()
+                              Ventana.Close()
+                          End Sub)
+                Call New Global.Photo_Ordered.My.MyApplication().Run({})
+            End Sub)
+        Programa.Start()
+        Programa.Join()
         Assert.IsType(Of FormPrincipal)(Abierta)
         Assert.Equal("Photo Ordered " & GetType(Form1).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyInformationalVersionAttribute), False)(0).InformationalVersion, Abierta.Text)
         Assert.True(Inicial.IsDisposed)

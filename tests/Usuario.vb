@@ -38,16 +38,21 @@ Public MustInherit Class Usuario
     End Function
 
     ''' <summary>
-    ''' Each answer goes, in order, to the next form that opens after this call, once it shows.
+    ''' Each answer goes, in order, to the next form that opens after this call, once it has shown
+    ''' for a moment, as a user sees it before acting.
     ''' </summary>
     Protected Shared Sub Responder(ParamArray Respuestas() As Action(Of Form))
         Dim Pendientes As New Queue(Of Action(Of Form))(Respuestas)
         Dim Vistas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim Reloj As New Timer With {.Interval = 50}
+        Dim Apareciendo As Form = Nothing
+        Dim Reloj As New Timer With {.Interval = 100}
         AddHandler Reloj.Tick,
             Sub()
-                Dim Nueva As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible And Not Vistas.Contains(f))
-                If Nueva Is Nothing Then Exit Sub
+                Dim Nueva As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible And f.ContainsFocus And Not Vistas.Contains(f))
+                If Nueva Is Nothing Or Nueva IsNot Apareciendo Then
+                    Apareciendo = Nueva
+                    Exit Sub
+                End If
                 Vistas.Add(Nueva)
                 If Pendientes.Count = 1 Then Reloj.Stop()
                 Pendientes.Dequeue()(Nueva)
@@ -71,7 +76,7 @@ Public MustInherit Class Usuario
     ''' </summary>
     Protected Shared Function Elegir(ParamArray Archivos() As String) As Action(Of Form)
         Return Sub(Dialogo)
-                   Controles(Dialogo).OfType(Of ComboBox).First(Function(c) c.Focused).Text = String.Join(" ", Archivos.Select(Function(a) """" & a & """"))
+                   Controles(Dialogo).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) And c.DropDownStyle = ComboBoxStyle.DropDown).Text = String.Join(" ", Archivos.Select(Function(a) """" & a & """"))
                    Aceptar(Dialogo)
                End Sub
     End Function
@@ -88,6 +93,23 @@ Public MustInherit Class Usuario
         Ventana.Show()
         Return Ventana
     End Function
+
+    ''' <summary>
+    ''' Opens the composer from the main window's Crear Nueva Pagina and runs Accion in it; the
+    ''' action ends by pressing Guardar Pagina de Proyecto or Cancelar.
+    ''' </summary>
+    Protected Shared Sub Componer(Ventana As FormPrincipal, Accion As Action(Of FormNuevaPagina))
+        Responder(Sub(Composer) Accion(CType(Composer, FormNuevaPagina)))
+        Ventana.CrearNuevaPagina.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Agregar Fotos a la Pagina, choosing these files.
+    ''' </summary>
+    Protected Shared Sub AgregarFotos(Composer As FormNuevaPagina, ParamArray Archivos() As String)
+        Responder(Elegir(Archivos))
+        Composer.AgregarFotos.PerformClick()
+    End Sub
 
     ''' <summary>
     ''' A double click on a control, as the mouse gives it.
