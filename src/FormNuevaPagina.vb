@@ -1536,6 +1536,7 @@ Public Class FormNuevaPagina
         ' FuncionAclarar takes the PictureBox itself rather than an image, so it works on
         ' ImagenEditable directly.
         Funcion.FuncionAclarar(ImagenEditable)
+        SubImagenEditable.Image = ImagenEditable.Image
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
@@ -1560,6 +1561,7 @@ Public Class FormNuevaPagina
                                                         "Photo Ordered", "bmp", MFS.FileName(Comando, False))
         ImagenEditable.Load(Comando)
         Funcion.FuncionOscurecer(ImagenEditable)
+        SubImagenEditable.Image = ImagenEditable.Image
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
