@@ -8,12 +8,20 @@ Imports System.Runtime.CompilerServices
 ''' folder of its own, so none of this touches the user's files.
 ''' </summary>
 Public MustInherit Class Usuario
+    Implements IDisposable
+
+    ''' <summary>
+    ''' The first failure inside an answer. The program's handlers skip errors, so it is raised when
+    ''' the test ends.
+    ''' </summary>
+    Private Shared Fallo As Exception
 
     Protected ReadOnly Documentos As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
     Protected ReadOnly Fotos As String = IO.Path.Combine(IO.Path.GetTempPath(), "fotos")
     Protected ReadOnly Temporal As String = IO.Path.Combine(IO.Path.GetTempPath(), "Photo Ordered")
 
     Protected Sub New()
+        Fallo = Nothing
         Dim Casa As String = Environment.GetEnvironmentVariable("PHOTOORDERED_TEST_HOME")
         If Casa = "" OrElse Not Documentos.StartsWith(Casa) Then Throw New InvalidOperationException("Run the tests with tests/run, which gives them a home of their own.")
         For Each Carpeta As String In {IO.Path.Combine(Documentos, "PhotoOrdered"), Temporal, Fotos}
@@ -55,7 +63,12 @@ Public MustInherit Class Usuario
                 End If
                 Vistas.Add(Nueva)
                 If Pendientes.Count = 1 Then Reloj.Stop()
-                Pendientes.Dequeue()(Nueva)
+                Try
+                    Pendientes.Dequeue()(Nueva)
+                Catch Problema As Exception
+                    If Fallo Is Nothing Then Fallo = Problema
+                    Nueva.Close()
+                End Try
             End Sub
         Reloj.Start()
     End Sub
@@ -143,5 +156,9 @@ Public MustInherit Class Usuario
         Loop
         Return Condicion()
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Fallo IsNot Nothing Then Throw New Exception("An answer to a dialog failed", Fallo)
+    End Sub
 
 End Class
