@@ -15,6 +15,7 @@ Public MustInherit Class Usuario
     ''' the test ends.
     ''' </summary>
     Private Shared Fallo As Exception
+    Private Shared ReadOnly Relojes As New List(Of Timer)
 
     Protected ReadOnly Documentos As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
     Protected ReadOnly Fotos As String = IO.Path.Combine(IO.Path.GetTempPath(), "fotos")
@@ -54,6 +55,7 @@ Public MustInherit Class Usuario
         Dim Vistas As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim Apareciendo As Form = Nothing
         Dim Reloj As New Timer With {.Interval = 100}
+        Relojes.Add(Reloj)
         AddHandler Reloj.Tick,
             Sub()
                 Dim Nueva As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible And f.ContainsFocus And Not Vistas.Contains(f))
@@ -66,7 +68,7 @@ Public MustInherit Class Usuario
                 Try
                     Pendientes.Dequeue()(Nueva)
                 Catch Problema As Exception
-                    If Fallo Is Nothing Then Fallo = Problema
+                    If Fallo Is Nothing Then Fallo = New Exception("Answering " & Nueva.GetType().Name & " '" & Nueva.Text & "'", Problema)
                     Nueva.Close()
                 End Try
             End Sub
@@ -157,8 +159,18 @@ Public MustInherit Class Usuario
         Return Condicion()
     End Function
 
+    ''' <summary>
+    ''' Ends the test's unanswered waits and closes its windows, so that none is taken for the next
+    ''' test's.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Fallo IsNot Nothing Then Throw New Exception("An answer to a dialog failed", Fallo)
+        Relojes.ForEach(Sub(Reloj) Reloj.Dispose())
+        Relojes.Clear()
+        For Each Ventana As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Ventana.Close()
+        Next
+        Application.DoEvents()
+        If Fallo IsNot Nothing Then Throw Fallo
     End Sub
 
 End Class
