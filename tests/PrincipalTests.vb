@@ -70,7 +70,7 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Sub DobleClickEnUnaPaginaLaMuestraMaximizada()
+    Sub DobleClickEnUnaPaginaMuestraSuVistaPrevia()
         Dim Ventana As FormPrincipal = Principal()
         Responder(Elegir(Foto("ancha.png", 400, 200, Color.Red, Color.Blue)))
         Ventana.AgregarNuevaPagina.PerformClick()
