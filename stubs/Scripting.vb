@@ -159,8 +159,8 @@ Namespace Global.Scripting
     End Class
 
     ''' <summary>
-    ''' What Folder and File share: the full path without a trailing separator, the name, the parent
-    ''' folder (Nothing at the root) and the drive.
+    ''' What Folder and File share: the full path without a trailing separator, the name (setting
+    ''' it renames the item in place), the parent folder (Nothing at the root) and the drive.
     ''' </summary>
     Public MustInherit Class FileSystemItem
 
@@ -176,6 +176,19 @@ Namespace Global.Scripting
                 Return Ruta
             End Get
         End Property
+
+        Public Property Name As String
+            Get
+                Return IO.Path.GetFileName(Ruta)
+            End Get
+            Set(Value As String)
+                Dim Nueva As String = IO.Path.Combine(IO.Path.GetDirectoryName(Ruta), Value)
+                Mover(Nueva)
+                Ruta = Nueva
+            End Set
+        End Property
+
+        Protected MustOverride Sub Mover(Destino As String)
 
         Public ReadOnly Property ParentFolder As Folder
             Get
@@ -201,19 +214,9 @@ Namespace Global.Scripting
             If Not IO.Directory.Exists(Ruta) Then Throw New IO.DirectoryNotFoundException("Path not found: " & FolderPath)
         End Sub
 
-        ''' <summary>
-        ''' Setting it renames the folder in place.
-        ''' </summary>
-        Public Property Name As String
-            Get
-                Return IO.Path.GetFileName(Ruta)
-            End Get
-            Set(Value As String)
-                Dim Nueva As String = IO.Path.Combine(IO.Path.GetDirectoryName(Ruta), Value)
-                IO.Directory.Move(Ruta, Nueva)
-                Ruta = Nueva
-            End Set
-        End Property
+        Protected Overrides Sub Mover(Destino As String)
+            IO.Directory.Move(Ruta, Destino)
+        End Sub
 
         ''' <summary>
         ''' The bytes of every file in the folder and its subfolders.
@@ -246,19 +249,9 @@ Namespace Global.Scripting
             If Not IO.File.Exists(Ruta) Then Throw New IO.FileNotFoundException("File not found", FilePath)
         End Sub
 
-        ''' <summary>
-        ''' Setting it renames the file in place.
-        ''' </summary>
-        Public Property Name As String
-            Get
-                Return IO.Path.GetFileName(Ruta)
-            End Get
-            Set(Value As String)
-                Dim Nueva As String = IO.Path.Combine(IO.Path.GetDirectoryName(Ruta), Value)
-                IO.File.Move(Ruta, Nueva)
-                Ruta = Nueva
-            End Set
-        End Property
+        Protected Overrides Sub Mover(Destino As String)
+            IO.File.Move(Ruta, Destino)
+        End Sub
 
     End Class
 

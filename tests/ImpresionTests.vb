@@ -28,13 +28,7 @@ Public Class ImpresionTests
     <Fact>
     Sub ImprimirProyectoDaUnaPaginaPorFilaGiradaAlPapel()
         Dim Ventana As FormPrincipal = Principal()
-        Dim Titulo As String = Nothing
-        Responder(Sub(Aviso)
-                      Titulo = Aviso.Text
-                      Aceptar(Aviso)
-                  End Sub)
-        Ventana.ImprimirProyecto.PerformClick()
-        Assert.Equal("No hay Páginas", Titulo)
+        Assert.Equal("No hay Páginas", Aviso(Ventana.ImprimirProyecto))
 
         Responder(Elegir(Foto("ancha.png", 400, 200, Color.Red, Color.Blue), Foto("alta.png", 200, 400, Color.Lime, Color.Yellow)))
         Ventana.AgregarNuevaPagina.PerformClick()

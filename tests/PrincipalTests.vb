@@ -90,13 +90,7 @@ Public Class PrincipalTests
     <Fact>
     Sub AbrirDirectorioDeProyectoLoMuestraEnElExplorador()
         Dim Ventana As FormPrincipal = Principal()
-        Dim Titulo As String = Nothing
-        Responder(Sub(Aviso)
-                      Titulo = Aviso.Text
-                      Aceptar(Aviso)
-                  End Sub)
-        Ventana.AbrirProyecto.PerformClick()
-        Assert.Equal("No hay Proyecto", Titulo)
+        Assert.Equal("No hay Proyecto", Aviso(Ventana.AbrirProyecto))
         Dim Explorador As String = Grabar("explorer.exe")
         Responder(Elegir(Foto("a.png", 40, 20, Color.Red, Color.Red)))
         Ventana.AgregarNuevaPagina.PerformClick()

@@ -76,6 +76,19 @@ Public MustInherit Class Usuario
     End Sub
 
     ''' <summary>
+    ''' Clicks the button, accepts the message it shows and returns the message's title.
+    ''' </summary>
+    Protected Shared Function Aviso(Boton As Button) As String
+        Dim Titulo As String = Nothing
+        Responder(Sub(Mensaje)
+                      Titulo = Mensaje.Text
+                      Aceptar(Mensaje)
+                  End Sub)
+        Boton.PerformClick()
+        Return Titulo
+    End Function
+
+    ''' <summary>
     ''' The dialog's default button: Yes, OK, Open or Print.
     ''' </summary>
     Protected Shared Sub Aceptar(Dialogo As Form)
