@@ -247,7 +247,7 @@ Module MFS
 
         On Error Resume Next
 
-        NewTotalTables = UBound(TablesOrigin.Table) - 2
+        NewTotalTables = UBound(TablesOrigin.Table) - 1
 
         ReDim DataSheetsTableDelete.Table(NewTotalTables)
 
@@ -799,12 +799,13 @@ Module MFS
 
                 If Not IncludedWord Then
 
-                    Position = Position - Len(WordStrings)
+                    Position = Position - 1
 
                     ToPositionWord = Left(TextStrings, Position)
 
                 Else
 
+                    If Position > Cero Then Position = Position + Len(WordStrings) - 1
                     ToPositionWord = Left(TextStrings, Position)
 
                 End If
@@ -820,12 +821,13 @@ Module MFS
 
                 If Not IncludedWord Then
 
-                    Position = Position - Len(WordStrings)
+                    Position = Position - 1
 
                     ToPositionWord = StrReverse(Left(TextStrings, Position))
 
                 Else
 
+                    If Position > Cero Then Position = Position + Len(WordStrings) - 1
                     ToPositionWord = StrReverse(Left(TextStrings, Position))
 
                 End If
@@ -836,7 +838,7 @@ Module MFS
 
     ''' <summary>
     ''' Returns the first path that is not an existing folder: InFolder\Tempo, then Tempo1, Tempo2,
-    ''' and so on. The folder is not created here.
+    ''' and so on. The folder is not created here, and a missing InFolder gives Nothing.
     ''' </summary>
     Public Function FreeFolderPath(InFolder As String, Optional FolderName As String = "Tempo") As String
 
@@ -844,6 +846,8 @@ Module MFS
         Dim FSO As Object
         Dim ObjFolder As Object
         Dim Tempo As String
+
+        On Error Resume Next
 
         FSO = CreateObject("Scripting.FileSystemObject")
 
@@ -1427,17 +1431,21 @@ Module MFS
 
         CarpetaTemporal = FolderPath
 
-        Do While FSO.FolderExists(CarpetaTemporal)
+        ' A folder whose parent is missing fails; the loop then goes up one level, and after each
+        ' folder it makes it starts again from FolderPath, until FolderPath exists.
+        Do While Not FSO.FolderExists(FolderPath)
             If Len(CarpetaTemporal) < 4 Then
                 Exit Do
             End If
             If Not FSO.FolderExists(CarpetaTemporal) Then
+                Err.Clear()
                 FSO.CreateFolder(CarpetaTemporal)
                 If Err.Number Then
+                    If StringParentFolder(CarpetaTemporal) = CarpetaTemporal Then Exit Do
                     CarpetaTemporal = StringParentFolder(CarpetaTemporal)
                 Else
                     FolderCreate = True
-                    Exit Do
+                    CarpetaTemporal = FolderPath
                 End If
             Else
                 Exit Do
@@ -1470,7 +1478,7 @@ Module MFS
     ''' <summary>
     ''' Starts the program through WMI Win32_Process.Create with ShowWindow 1, a normal window. It
     ''' then blocks the calling thread until a Win32_ProcessStopTrace event reports the same process
-    ''' id. Returns False when Create returns non-zero.
+    ''' id. Returns False when Create returns non-zero, or when WMI or its events cannot be had.
     ''' </summary>
     Public Function RunAndWaitToKill(FilePath As String) As Boolean
 
@@ -1498,15 +1506,21 @@ Module MFS
 
         objProcess = objWMIService.Get("Win32_Process")
 
+        ' The stop events are asked for before the program starts, so that one which ends at once
+        ' is seen too. Without WMI or the rights for the query, nothing is started.
+        objStartTrace = objWMIService.ExecNotificationQuery("SELECT * FROM Win32_ProcessStopTrace")
+
+        If Err.Number Then Exit Function
+
         intReturn = objProcess.Create(FilePath, Nothing, objConfig, intProcessID)
 
         If Not intReturn = Cero Then Exit Function
 
-        objStartTrace = objWMIService.ExecNotificationQuery("SELECT * FROM Win32_ProcessStopTrace")
-
         Do
 
             objLatestProcess = objStartTrace.NextEvent
+
+            If Err.Number Then Exit Function
 
             ' Stop events arrive for every process on the machine, so events with other ids are
             ' skipped.
@@ -1549,7 +1563,7 @@ Module MFS
 
     ''' <summary>
     ''' Without the extension, the extension and its dot are cut from the end: "photo.jpg" gives
-    ''' "photo".
+    ''' "photo", and a name with no extension is returned whole.
     ''' </summary>
     Public Function FileName(FilePath As String, Optional NameAndExtension As Boolean = True) As String
 
@@ -1570,7 +1584,9 @@ Module MFS
 
         Else
 
-            FileName = Left(File, Len(File) - (Len(FileExtension(FilePath)) + 1))
+            FileName = File
+
+            If Not FileExtension(FilePath) = vbNullString Then FileName = Left(File, Len(File) - (Len(FileExtension(FilePath)) + 1))
 
         End If
 
@@ -2381,7 +2397,7 @@ Module MFS
 
                 Linea = InputBox(Tit, "Contraseña", Nothing)
 
-                If Linea = vbNullString Then MsgBox("Cancelado por el usuario", MsgBoxStyle.Critical, "Cancelado") : Exit Function
+                If Linea = vbNullString Then FileClose(File) : MsgBox("Cancelado por el usuario", MsgBoxStyle.Critical, "Cancelado") : Exit Function
 
                 If Linea = SecurityModule.ReadSecureString(PasString) Then
 
@@ -2413,6 +2429,8 @@ Module MFS
         ' here.
         If Not Linea = SecurityModule.ReadSecureString(PasString) Then
 
+            FileClose(File)
+
             MsgBox("Contraseña incorrecta", MsgBoxStyle.Critical, "Contraseña incorrecta")
 
             Exit Function
@@ -2435,7 +2453,7 @@ Module MFS
 
         For TAtras = 1 To DondeTermina Step 32000
 
-            DLote = DondeTermina - TAtras
+            DLote = DondeTermina - TAtras + 1
 
             If DLote < 32000 Then
 
