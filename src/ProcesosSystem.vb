@@ -106,9 +106,10 @@ Module ProcesosSystem
         If Direction = MFS.MFSStringsDirection.ToLeft Then
             P = InStr(Uno, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                P = P - Len(WordStrings)
+                P = P - 1
                 ToPositionWord = Left(TextStrings, P)
             Else
+                If P > Cero Then P = P + Len(WordStrings) - 1
                 ToPositionWord = Left(TextStrings, P)
             End If
 
@@ -119,9 +120,10 @@ Module ProcesosSystem
             WordStrings = StrReverse(WordStrings)
             P = InStr(Uno, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                P = P - Len(WordStrings)
+                P = P - 1
                 ToPositionWord = StrReverse(Left(TextStrings, P))
             Else
+                If P > Cero Then P = P + Len(WordStrings) - 1
                 ToPositionWord = StrReverse(Left(TextStrings, P))
             End If
         End If
@@ -145,6 +147,7 @@ Module ProcesosSystem
         PWinReader = PWin.StandardOutput
         TaskList = PWinReader.ReadToEnd()
         PWinReader.Close()
+        PWin.Dispose()
     End Function
     Public Function PingToHost(ByVal strArgumentos As String) As String
         Dim PInfo As ProcessStartInfo
@@ -163,6 +166,7 @@ Module ProcesosSystem
         PWinReader = PWin.StandardOutput
         PingToHost = PWinReader.ReadToEnd()
         PWinReader.Close()
+        PWin.Dispose()
     End Function
     Public Function NetSTAT() As String
         Dim PInfo As ProcessStartInfo
@@ -180,6 +184,7 @@ Module ProcesosSystem
         PWinReader = PWin.StandardOutput
         NetSTATResult = PWinReader.ReadToEnd()
         PWinReader.Close()
+        PWin.Dispose()
         NetSTAT = NetSTATResult
         ' The message box is modal, so the result is not returned until the user dismisses it.
         MsgBox("Finalizado")
@@ -201,6 +206,7 @@ Module ProcesosSystem
         PWinReader = PWin.StandardOutput
         TraceDirection = PWinReader.ReadToEnd()
         PWinReader.Close()
+        PWin.Dispose()
     End Function
 #End Region
 #Region "Process Wmi"
@@ -245,7 +251,8 @@ Module ProcesosSystem
     End Function
     ''' <summary>
     ''' The user query runs twice: once through GetProcessUserCount to size the array, and once here
-    ''' to fill it. With no match the bound is -1 and the array is empty.
+    ''' to fill it, growing the array when the second finds more. With no match the bound is -1 and
+    ''' the array is empty.
     ''' </summary>
     Public Function GetProcessListByUser(ByVal NombreUsuario As String, Optional ByVal StringComputer As String = Punto) As ProcessList
         Static ProcSet As WbemScripting.SWbemObjectSet
@@ -269,6 +276,7 @@ Module ProcesosSystem
             ResultadoOwner = ProcCus.GetOwner(OwnerUserName, OwnerDomainName)
             If LCase(OwnerUserName) = LCase(NombreUsuario) Then
                 Resultado = Nada
+                If N > UBound(ProcList.PItem) Then ReDim Preserve ProcList.PItem(N)
                 ProcList.PItem(N).PID = ProcCus.ProcessId
                 ProcList.PItem(N).PHandle = ProcCus.ProcessId
                 ProcList.PItem(N).PName = ProcCus.Name
@@ -299,12 +307,12 @@ Module ProcesosSystem
         GetColumnProcesses = ProcSet
     End Function
     ''' <summary>
-    ''' The array is sized by GetProcessCount, which is a separate query, so PCount reflects only
-    ''' the entries enumerated here.
+    ''' The array is sized by GetProcessCount, which is a separate query, and grows when this one
+    ''' finds more, so PCount reflects only the entries enumerated here.
     ''' </summary>
     Public Function GetProcessList(Optional ByVal StringComputer As String = Punto) As ProcessList
         Static ProcSet As WbemScripting.SWbemObjectSet
-        Static ProcCus As WbemScripting.SWbemObject
+        Static ProcCus As Object
         Static N As Integer
         Static Resultado As String
         Static OwnerUserName, OwnerDomainName As String
@@ -320,6 +328,7 @@ Module ProcesosSystem
         N = 0
         For Each ProcCus In ProcSet
             Resultado = Nada
+            If N > UBound(ProcList.PItem) Then ReDim Preserve ProcList.PItem(N)
             ProcList.PItem(N).PID = ProcCus.ProcessId
             ProcList.PItem(N).PHandle = ProcCus.ProcessId
             ProcList.PItem(N).PName = ProcCus.Name
@@ -365,6 +374,8 @@ Module ProcesosSystem
                 GetProcessItem.PCreationTime = ObtainDateOrTime(False, Resultado)
                 GetProcessItem.PCommandLine = ProcCus.CommandLine
                 GetProcessItem.PVirtualSize = ProcCus.VirtualSize
+                OwnerUserName = Nothing
+                OwnerDomainName = Nothing
                 ResultadoOwner = ProcCus.GetOwner(OwnerUserName, OwnerDomainName)
                 GetProcessItem.PNameUser = OwnerUserName
                 GetProcessItem.PNameDomain = OwnerDomainName
@@ -408,13 +419,13 @@ Module ProcesosSystem
     ''' gives "dd/mm/yyyy" or "HH:MM".
     ''' </summary>
     Private Function ObtainDateOrTime(ByVal DateTrueTimeFalse As Boolean, ByVal OriginalDateCreation As String) As String
-        Static AnoGrabado As String
-        Static MesGrabado As String
-        Static DiaGrabado As String
-        Static HoraGrabado As String
-        Static MinutoGrabado As String
-        Static SegundosGrabado As String
-        Static LongAno As Long
+        Dim AnoGrabado As String
+        Dim MesGrabado As String
+        Dim DiaGrabado As String
+        Dim HoraGrabado As String
+        Dim MinutoGrabado As String
+        Dim SegundosGrabado As String
+        Dim LongAno As Long
         On Error Resume Next
         AnoGrabado = Left(OriginalDateCreation, Cuatro)
         LongAno = Len(OriginalDateCreation) - Cuatro
