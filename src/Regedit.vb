@@ -139,7 +139,7 @@ Module Regedit
         Dim ObjShell = CreateObject("WScript.Shell")
         With ObjShell
             ' A KeyType outside these cases writes nothing. Write errors are swallowed, and the
-            ' function returns no value.
+            ' function returns True only when none was raised.
             Select Case KeyType
                 Case Regedit.RegistryKeyTypes.RegDWord
                     .RegWrite(KeyRegPath, ValueRegKey, "REG_DWORD")
@@ -148,11 +148,14 @@ Module Regedit
                 Case Regedit.RegistryKeyTypes.RegSZ
                     .RegWrite(KeyRegPath, ValueRegKey, "REG_SZ")
                 Case Regedit.RegistryKeyTypes.RegMultiSZ
-                    .RegWrite(KeyRegPath, ValueRegKey, "REG_MULTI_SZ")
+                    ' The shell's RegWrite takes no REG_MULTI_SZ, so a string array goes through
+                    ' the registry itself.
+                    Microsoft.Win32.Registry.SetValue(StringParentFolder(KeyRegPath), ToPositionWord(KeyRegPath, "\", RegeditStringsDirection.ToRight, False), ValueRegKey, Microsoft.Win32.RegistryValueKind.MultiString)
                 Case Regedit.RegistryKeyTypes.RegExpandSZ
                     .RegWrite(KeyRegPath, ValueRegKey, "REG_EXPAND_SZ")
             End Select
         End With
+        If Err.Number = Nothing Then WriteKey = True
         ObjShell = Nothing
     End Function
     Public Function ReadKey(ByVal KeyRegPath As String)
@@ -173,15 +176,15 @@ Module Regedit
     End Function
     ''' <summary>
     ''' Defaults to the machine-wide Run key. The value name is ApplicationName, and its data is
-    ''' ApplicationPath.
+    ''' ApplicationPath. Returns what WriteKey returns: False when the write failed.
     ''' </summary>
     Public Function AddStartup(ByVal ApplicationPath As String, ByVal ApplicationName As String, Optional ByVal SetIn As Regedit.RegistryStartup = RegistryStartup.StartupLocalMachine)
         On Error Resume Next
         Select Case SetIn
             Case Regedit.RegistryStartup.StartupLocalMachine
-                Regedit.WriteKey("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\" & ApplicationName, ApplicationPath, Regedit.RegistryKeyTypes.RegSZ)
+                AddStartup = Regedit.WriteKey("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\Run\" & ApplicationName, ApplicationPath, Regedit.RegistryKeyTypes.RegSZ)
             Case Regedit.RegistryStartup.StartupCurrentUser
-                Regedit.WriteKey("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run\" & ApplicationName, ApplicationPath, Regedit.RegistryKeyTypes.RegSZ)
+                AddStartup = Regedit.WriteKey("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run\" & ApplicationName, ApplicationPath, Regedit.RegistryKeyTypes.RegSZ)
         End Select
     End Function
     Public Function DeleteStartup(ByVal ApplicationName As String, Optional ByVal SetIn As Regedit.RegistryStartup = RegistryStartup.StartupLocalMachine)
@@ -204,9 +207,10 @@ Module Regedit
             ' result is "abc\", or "abc" when the word is excluded.
             lenght = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                lenght = lenght - Len(WordStrings)
+                lenght = lenght - 1
                 ToPositionWord = Left(TextStrings, lenght)
             Else
+                If lenght > 0 Then lenght = lenght + Len(WordStrings) - 1
                 ToPositionWord = Left(TextStrings, lenght)
             End If
         ElseIf Direction = RegeditStringsDirection.ToRight Then
@@ -217,9 +221,10 @@ Module Regedit
             WordStrings = StrReverse(WordStrings)
             lenght = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                lenght = lenght - Len(WordStrings)
+                lenght = lenght - 1
                 ToPositionWord = StrReverse(Left(TextStrings, lenght))
             Else
+                If lenght > 0 Then lenght = lenght + Len(WordStrings) - 1
                 ToPositionWord = StrReverse(Left(TextStrings, lenght))
             End If
         End If

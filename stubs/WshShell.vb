@@ -42,9 +42,9 @@ Namespace Global.IWshRuntimeLibrary
         End Function
 
         ''' <summary>
-        ''' Type is REG_SZ, REG_EXPAND_SZ, REG_DWORD, REG_BINARY or REG_MULTI_SZ. A REG_SZ value is
-        ''' stored as the text CStr gives, so a number or an enum such as FontStyle is stored as its
-        ''' number.
+        ''' Type is REG_SZ, REG_EXPAND_SZ, REG_DWORD or REG_BINARY; any other is an error, as in
+        ''' Windows Script Host. A REG_SZ value is stored as the text CStr gives, so a number or an
+        ''' enum such as FontStyle is stored as its number.
         ''' </summary>
         Public Sub RegWrite(Name As String, Value As Object, Optional Type As String = "REG_SZ")
             Dim Ruta As String = Nothing, Valor As String = Nothing
@@ -58,8 +58,6 @@ Namespace Global.IWshRuntimeLibrary
                         Clave.SetValue(Valor, CInt(Value), Microsoft.Win32.RegistryValueKind.DWord)
                     Case "REG_BINARY"
                         Clave.SetValue(Valor, BitConverter.GetBytes(CInt(Value)), Microsoft.Win32.RegistryValueKind.Binary)
-                    Case "REG_MULTI_SZ"
-                        Clave.SetValue(Valor, New String() {CStr(Value)}, Microsoft.Win32.RegistryValueKind.MultiString)
                     Case Else
                         Throw New ArgumentException("Invalid registry type " & Type)
                 End Select
