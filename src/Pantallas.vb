@@ -9,7 +9,7 @@ Module Pantallas
     ''Tipos Necesarios
     <DllImport("user32.dll", EntryPoint:="GetCursorPos")> Private Function GetCursorPos(ByRef lpPoint As POINT_API) As Boolean
     End Function
-    <DllImport("user32.dll", EntryPoint:="SetCursorPos")> Private Function SetCursorPos(ByRef lpPoint As POINT_API) As Boolean
+    <DllImport("user32.dll", EntryPoint:="SetCursorPos")> Private Function SetCursorPos(X As Integer, Y As Integer) As Boolean
     End Function
     Public Structure PantallasMedidasObjeto
         Dim Left As Integer
@@ -94,9 +94,9 @@ Module Pantallas
         If DimensionesDelCuadro.Height > MedidasDelMonitor.Height Then Exit Function
         ''Si la izquierda del cuadro bien tiene un punto menos 2, bien
         ''la medida del lado, se encuentra dentro de los rangos del monitor
-        If PosicionDelCuadro.Left + DimensionesDelCuadro.Width > MedidasDelMonitor.Left And PosicionDelCuadro.Left + DimensionesDelCuadro.Width < MedidasDelMonitor.Width Then
+        If PosicionDelCuadro.Left > MedidasDelMonitor.Left And PosicionDelCuadro.Left + DimensionesDelCuadro.Width < MedidasDelMonitor.Width Then
             ''Si la parte superior del cuadro menos 2 o bien la medida de abajo, se encuentra dentro de los rangos del monitor
-            If PosicionDelCuadro.Top + DimensionesDelCuadro.Height > MedidasDelMonitor.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDelMonitor.Height Then
+            If PosicionDelCuadro.Top > MedidasDelMonitor.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDelMonitor.Height Then
                 ''Se restauran las mismas posiciones
                 PosicionLibre.Left = PosicionDelCuadro.Left
                 PosicionLibre.Top = PosicionDelCuadro.Top
@@ -113,6 +113,8 @@ Module Pantallas
             ''Es mayor el horizontal del cuadro que el horizontal del monitor, por eso el Funcion DragDrop está
             ''obligado a devolver una posición más a la izquierda para que no se salga del margen derecho
             PosicionDelCuadro.Left = MedidasDelMonitor.Width - (DimensionesDelCuadro.Width + 2)
+            ' The bottom is kept on the monitor too, as in the branch above.
+            If Not (PosicionDelCuadro.Top > MedidasDelMonitor.Top And PosicionDelCuadro.Top + DimensionesDelCuadro.Height < MedidasDelMonitor.Height) Then PosicionDelCuadro.Top = MedidasDelMonitor.Height - (DimensionesDelCuadro.Height + 2)
             PosicionLibre.Left = PosicionDelCuadro.Left
             PosicionLibre.Top = PosicionDelCuadro.Top
             Exit Function
@@ -134,17 +136,17 @@ Module Pantallas
         Dim iPos As POINT_API
         iPos.X = Posicion.Left
         iPos.Y = Posicion.Top
-        SetCursorPos(iPos)
+        SetCursorPos(iPos.X, iPos.Y)
     End Sub
 
     ''Devuelve si el objeto cabe dentro de este otro objeto
     Public Function EncajaElObjeto(ByRef EsteObjeto As PantallasMedidasObjeto, ByRef DentroDeEsteObjeto As PantallasMedidasObjeto) As Boolean
-        ' The comparisons are strict on each axis, and one axis passing is enough. The Width and
-        ' Height of the two boxes are compared directly, not their right or bottom edges.
+        ' The comparisons are strict on each axis, and both axes must pass: the left and top edges,
+        ' then the right and bottom edges.
         On Error Resume Next
         EncajaElObjeto = False
-        If EsteObjeto.Left > DentroDeEsteObjeto.Left And EsteObjeto.Width < DentroDeEsteObjeto.Width Then EncajaElObjeto = True : Exit Function
-        If EsteObjeto.Top > DentroDeEsteObjeto.Top And EsteObjeto.Height < DentroDeEsteObjeto.Height Then
+        If Not (EsteObjeto.Left > DentroDeEsteObjeto.Left And EsteObjeto.Left + EsteObjeto.Width < DentroDeEsteObjeto.Left + DentroDeEsteObjeto.Width) Then Exit Function
+        If EsteObjeto.Top > DentroDeEsteObjeto.Top And EsteObjeto.Top + EsteObjeto.Height < DentroDeEsteObjeto.Top + DentroDeEsteObjeto.Height Then
             EncajaElObjeto = True
         Else ''DragDrop está fuera del area de pantalla
             ''Salvar el objeto
@@ -163,8 +165,8 @@ Module Pantallas
         If AreaMonitor.Left > MedidasDelObjeto.Left Then NoEncajaEnPantalla = True : Exit Function
         ''Aqui se comprueba que en lugar de haber "perdido la ubicación" Quiza el programa está en el area negativa del puerto padre
         If AreaMonitor.Top > MedidasDelObjeto.Top Then NoEncajaEnPantalla = True : Exit Function
-        If AreaMonitor.Width < MedidasDelObjeto.Width Then NoEncajaEnPantalla = True : Exit Function
-        If AreaMonitor.Height < MedidasDelObjeto.Height Then
+        If AreaMonitor.Left + AreaMonitor.Width < MedidasDelObjeto.Left + MedidasDelObjeto.Width Then NoEncajaEnPantalla = True : Exit Function
+        If AreaMonitor.Top + AreaMonitor.Height < MedidasDelObjeto.Top + MedidasDelObjeto.Height Then
             NoEncajaEnPantalla = True
         Else ''DragDrop está fuera del area de pantalla
             ''Salvar el objeto
