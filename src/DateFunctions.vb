@@ -377,8 +377,8 @@ Module DateFunctions
 
     ''' <summary>
     ''' Week of the year. It starts at 1 and adds one for every Monday (Spanish) or Sunday (English)
-    ''' from 1 January up to Fecha. Unlike NumeroSemanasMes, a week start on 1 January is counted
-    ''' too, so a year beginning on a Monday is already at week 2 on that day.
+    ''' after 1 January up to Fecha. As in NumeroSemanasMes, a week start on 1 January is not
+    ''' counted, since week 1 already begins there.
     ''' </summary>
     Function NumeroSemana(ByVal Fecha As Date, Optional ByVal LangTrueESFalseEN As Boolean = True) As Integer
         On Error Resume Next
@@ -394,7 +394,7 @@ Module DateFunctions
                         Exit For
                     Else
                         If mxT <= Fecha Then
-                            If DiaSemana(mxT) = 1 Then
+                            If DiaSemana(mxT) = 1 And Not (NumMes = 1 And Dia = 1) Then
                                 nd += 1
                             End If
                         Else
@@ -414,7 +414,7 @@ Module DateFunctions
                         Exit For
                     Else
                         If mxT <= Fecha Then
-                            If DiaSemana(mxT) = 7 Then
+                            If DiaSemana(mxT) = 7 And Not (NumMes = 1 And Dia = 1) Then
                                 nd += 1
                             End If
                         Else
