@@ -132,9 +132,9 @@ Module Machine
 
     Public Sub SuspendMachine(ByRef HandleInt As Integer)
         On Error Resume Next ''Funciona !!
-        Dim Funcion_ As String
-        Funcion_ = "rundll32.exe PowrProf.dll, SetSuspendState"
-        Call MFS.FileRunCommand(HandleInt, Funcion_)
+        ' Asked of Windows itself: through rundll32, SetSuspendState gets a non-zero first
+        ' argument and hibernates wherever hibernation is on.
+        Application.SetSuspendState(PowerState.Suspend, False, False)
     End Sub
 
     ''Reinicia el equipo
