@@ -140,7 +140,10 @@ Public Class FormNuevaPagina
         ' With an empty list the page keeps only the white background, the title and the footer.
         If Listado.Items.Count > 0 Then
             ' SubItems(1) is the path of the temporary copy made in AgregarFotos.
-            Dim Foto As New Bitmap(Listado.Items(0).SubItems(1).Text)
+            ' Each photo is read into memory, so that its temporary file is not held open by the
+            ' page and Paint can save over it.
+            Dim Cargar = Function(Ruta As String) New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Ruta)))
+            Dim Foto As Bitmap = Cargar(Listado.Items(0).SubItems(1).Text)
 
             Dim Grafico As New Grafics()
 
@@ -148,7 +151,7 @@ Public Class FormNuevaPagina
             Select Case Listado.Items.Count - 1
                 Case 0
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 1 fotos------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' A photo larger than 1102 x 708 in either direction goes through
                         ' CambiarTamano and is placed at (10,10). A smaller one keeps its size and
@@ -173,7 +176,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
                     Else
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Portrait swaps the limits to 708 wide by 1102 tall.
                         If Foto.Width > 708 Or Foto.Height > 1102 Then
@@ -196,7 +199,7 @@ Public Class FormNuevaPagina
 
                 Case 1
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 2 FOTOS------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Two photos sit side by side, each cell (1102 - 20) / 2 = 541 wide and
                         ' 708 tall. The second cell starts at x = 541 + 30 = 571.
@@ -217,7 +220,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > 708 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, 708)
@@ -239,7 +242,7 @@ Public Class FormNuevaPagina
                         numerosegundo = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
                     Else
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Portrait stacks the two photos instead. Each cell is 708 wide and 541
                         ' tall, and the second starts at y = 571.
@@ -260,7 +263,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > 708 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, (1102 - 20) / 2)
@@ -283,7 +286,7 @@ Public Class FormNuevaPagina
 
                 Case 2
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 3 FOTOS------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Three photos in landscape: two cells of 541 x 344 on top, where (728 -
                         ' 40) / 2 = 344. The third spans the full 1102 width below, starting at y
@@ -305,7 +308,7 @@ Public Class FormNuevaPagina
                         numerosegundo = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
@@ -324,7 +327,7 @@ Public Class FormNuevaPagina
                         numeroprimer = (1102 - 20) / 2 + 30 + 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > 1102 Then
                             Foto = Grafico.CambiarTamano(Foto, 1102, (728 - 40) / 2)
@@ -345,7 +348,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
                     Else
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Portrait with three photos: two cells 344 wide on top, with the third
                         ' 708 wide starting at y = 571.
@@ -366,10 +369,10 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
-                            Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, 1102 / 2)
+                            Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
                             totalsubitems = Foto.Width
                             totalelementos = Foto.Height
                             numerosegundo = 10
@@ -385,7 +388,7 @@ Public Class FormNuevaPagina
                         numeroprimer = (728 - 40) / 2 + 30
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Width > 708 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, (1102 - 20) / 2)
@@ -410,7 +413,7 @@ Public Class FormNuevaPagina
                     ' Four photos form a 2 x 2 grid of 541 x 344 cells. Corners are at x 10 or 571
                     ' and y 10 or 374.
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 4 FOTOS------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
@@ -429,7 +432,7 @@ Public Class FormNuevaPagina
                         numerosegundo = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
@@ -448,7 +451,7 @@ Public Class FormNuevaPagina
                         numeroprimer = (1102 - 20) / 2 + 30 + 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
@@ -467,7 +470,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
@@ -488,7 +491,7 @@ Public Class FormNuevaPagina
                     Else
                         ' Portrait four uses 344 x 541 cells, with corners at x 10 or 374 and y 10
                         ' or 571.
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
@@ -507,10 +510,10 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
-                            Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, 1102 / 2)
+                            Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
                             totalsubitems = Foto.Width
                             totalelementos = Foto.Height
                             numerosegundo = 10
@@ -526,7 +529,7 @@ Public Class FormNuevaPagina
                         numeroprimer = (728 - 40) / 2 + 30
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
@@ -545,7 +548,7 @@ Public Class FormNuevaPagina
                         numeroprimer = 10
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
@@ -570,7 +573,7 @@ Public Class FormNuevaPagina
                     ' are taken from the resized photo's own width and height, so a smaller result
                     ' from CambiarTamano moves the next cells.
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 5 FOTOS------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         totalsubitems = Foto.Width
@@ -578,7 +581,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         numeroprimer = 30 + Foto.Width
@@ -586,7 +589,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, 728 - 40)
                         totalsubitems = Foto.Width - 50
@@ -596,7 +599,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         totalsubitems = Foto.Width - 20
@@ -606,7 +609,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(4).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         numeroprimer = 30 + Foto.Width
@@ -614,7 +617,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
                     Else
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         totalsubitems = Foto.Width - 20
@@ -622,7 +625,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 10
@@ -630,7 +633,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, 728 - 40, (1102 - 40) / 3)
                         totalsubitems = Foto.Width
@@ -641,7 +644,7 @@ Public Class FormNuevaPagina
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         totalsubitems = Foto.Width - 20
@@ -652,7 +655,7 @@ Public Class FormNuevaPagina
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
 
-                        Foto = New Bitmap(Listado.Items(4).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 30 + Foto.Width
@@ -665,7 +668,7 @@ Public Class FormNuevaPagina
                     ' results, x is 10, 384 or 758 and y is 10 or 374, so the rightmost cell ends
                     ' at 1112.
                     If OptHorizontal.Checked = True Then '-------------------en HORIZONTE, 6 FOTOS------------'
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         totalsubitems = Foto.Width
@@ -673,7 +676,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         numeroprimer = 30 + Foto.Width
@@ -683,7 +686,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         totalsubitems = Foto.Width
@@ -693,7 +696,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         totalsubitems = Foto.Width
@@ -703,7 +706,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(4).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         numeroprimer = 30 + Foto.Width
@@ -711,7 +714,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(5).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(5).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
                         numeroprimer = 50 + Foto.Width * 2
@@ -721,7 +724,7 @@ Public Class FormNuevaPagina
                     Else
                         ' Portrait six uses 2 columns by 3 rows of 344 x 354 cells. x is 10 or
                         ' 374, and y is 10, 384 or 758.
-                        Foto = New Bitmap(Listado.Items(0).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         totalsubitems = Foto.Width
@@ -730,7 +733,7 @@ Public Class FormNuevaPagina
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
 
-                        Foto = New Bitmap(Listado.Items(1).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 10
@@ -738,7 +741,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(2).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 10
@@ -746,7 +749,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(3).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 30 + Foto.Width
@@ -754,7 +757,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(4).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 30 + Foto.Width
@@ -762,7 +765,7 @@ Public Class FormNuevaPagina
                         g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
 
-                        Foto = New Bitmap(Listado.Items(5).SubItems(1).Text)
+                        Foto = Cargar(Listado.Items(5).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
                         numeroprimer = 30 + Foto.Width
@@ -771,6 +774,8 @@ Public Class FormNuevaPagina
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(5).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
                     End If
             End Select
+            Foto.Dispose()
+            Grafico.Dispose()
         End If
 
         ' In VB, comparing a String with Nothing treats Nothing as "", so an empty title is not
@@ -792,6 +797,7 @@ Public Class FormNuevaPagina
 
             ' The caption brush is no longer needed once the photos are drawn, so b is reused for
             ' the title colour.
+            b.Dispose()
             b = New System.Drawing.SolidBrush(ColorTitulo.BackColor)
             g.DrawString(TituloPagina.Text, FuenteTitulo.Font, b, numeroprimer, numerosegundo)
 
@@ -810,6 +816,7 @@ Public Class FormNuevaPagina
                 numeroprimer = (728 / 2) - (FuentePie.Width / 2)
                 numerosegundo = 1122 - (FuentePie.Height + 5)
             End If
+            b.Dispose()
             b = New System.Drawing.SolidBrush(ColorPie.BackColor)
             g.DrawString(PiePagina.Text, FuentePie.Font, b, numeroprimer, numerosegundo)
 
@@ -823,6 +830,9 @@ Public Class FormNuevaPagina
         ' TraetePagina is therefore not the one shown in the preview. Imagen uses StretchImage, so
         ' the 1122-pixel-wide page shrinks to fit 312 pixels.
         Imagen.Image = SubImagen.Image.Clone
+        g.Dispose()
+        p.Dispose()
+        b.Dispose()
     End Sub
 
 
@@ -920,7 +930,7 @@ Public Class FormNuevaPagina
         DialogoAbrir.Filter = "Archivo de Imagen ( *.bmp )|*.bmp|" & _
             "Archivo de Imagen Comprimida ( *.png )|*.png|" & _
             "Archivo de Imagen Comprimida ( *.jpg )|*.jpg|" & _
-            "Archivo de Imagen Comprimida ( *.jpeg )|*.jpg|" & _
+            "Archivo de Imagen Comprimida ( *.jpeg )|*.jpeg|" & _
             "Archivos de Imagen Comprimida ( *.gif )|*.gif"
         DialogoAbrir.Multiselect = True
 
