@@ -141,7 +141,9 @@ Public Class FormPrincipal
                         ' The image is copied into the project folder and the list points at the
                         ' copy, so later printing and preview do not depend on the original file.
                         Dim NombreArchivo As String = MFS.FreeFilePath(TemporalFolder, MFS.FileExtension(Archivo), MFS.FileName(Archivo, False))
+                        Err.Clear()
                         FileCopy(Archivo, NombreArchivo)
+                        If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number) : Continue For
                         NuevoItem.SubItems.Add(NombreArchivo)
                         ' Loaded only to read the width and height for the orientation column.
                         Imagen.Load(NombreArchivo)
@@ -210,7 +212,10 @@ Public Class FormPrincipal
 
                 ' The same counter fills the array, so it must be reset to 0 before printing
                 ' starts.
+                Err.Clear()
                 Imagenes(Manejador) = Image.FromFile(Elemento.SubItems(1).Text)
+                ' A page that cannot be read stops the job before anything is printed.
+                If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number) : Exit Sub
                 Manejador = Manejador + 1
 
             Next
