@@ -7,6 +7,7 @@ Public Class Grafics
 
     'Declaramos la API en los "Generales" de un formulario:
     Private Declare Function ExtractIconEx Lib "shell32.dll" Alias "ExtractIconExA" (ByVal lpszFile As String, ByVal nIconIndex As Int32, ByRef phiconLarge As IntPtr, ByRef phiconSmall As IntPtr, ByVal nIcons As Int32) As Int32
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     Private Archivo As String
     Private Alto As Integer
     Private Largo As Integer
@@ -293,7 +294,7 @@ Public Class Grafics
             ' processed. A height of 216 gives rows 0 to 107.
             For i = (Alto / 2 - 1) To 0 Step -1
                 ElColor = miimagenVieja.GetPixel(j, i)
-                miimagenNueva.SetPixel(j, Alto - 1 - 1, ElColor)
+                miimagenNueva.SetPixel(j, Alto - 1 - i, ElColor)
             Next i
         Next j
 
@@ -350,7 +351,7 @@ Public Class Grafics
         For j = (Largo / 2 - 1) To 0 Step -1
             For i = 0 To (Alto - 1)
                 ElColor = miimagenVieja.GetPixel(j, i)
-                miimagenNueva.SetPixel(Largo - 1 - 1, i, ElColor)
+                miimagenNueva.SetPixel(Largo - 1 - j, i, ElColor)
             Next i
         Next j
 
@@ -413,17 +414,20 @@ Public Class Grafics
             Dim theIcon As Icon = System.Drawing.Icon.FromHandle(icoHandleL)
             ' The bitmap is cloned so that the returned image does not depend on the Icon object.
             icoRes = theIcon.ToBitmap.Clone
+            theIcon.Dispose()
         End If
+        ' The bitmap is a copy, so both handles that ExtractIconEx made are released.
+        DestroyIcon(icoHandleL)
+        DestroyIcon(icoHandleS)
 
         Return icoRes
     End Function
     ' Cambiar el tamaño de una imagen
     Public Function CambiarTamano(ByVal Imagen As Image, ByVal X As Integer, ByVal Y As Integer) As Image
-        ' A zero or negative X or Y makes New Bitmap fail. Every later statement then fails in
-        ' turn, and the function returns a copy of whatever Imagen1 last held, or Nothing if it
-        ' held nothing.
+        ' A zero or negative X or Y makes New Bitmap fail, and the function then returns Nothing.
         On Error Resume Next
         Dim nuevaImagen As New Bitmap(X, Y)
+        If Err.Number Then Return Nothing
         Dim miGrafico As Graphics = Graphics.FromImage(nuevaImagen)
 
         Me.Imagen1.Left = 1
@@ -491,8 +495,9 @@ Public Class Grafics
         On Error Resume Next
         Me.Imagen1.Left = 1
         Me.Imagen1.Top = 1
-        Me.Imagen1.Width = Imagen.Height
-        Me.Imagen1.Height = Imagen.Width
+        ' A half turn keeps the width and height.
+        Me.Imagen1.Width = Imagen.Width
+        Me.Imagen1.Height = Imagen.Height
 
         Me.Imagen1.Image = Imagen.Clone
 

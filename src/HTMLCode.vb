@@ -135,13 +135,13 @@ Module HTMLCode
     Public Function HTMLLinkCode(ByVal DireccionLink As String, ByVal TextCodeLink As String, Optional ByVal StyleTextCode As String = "", Optional ByVal LinkInNewPage As Boolean = False) As String
         If StyleTextCode = Nothing Then
             If LinkInNewPage Then
-                Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & " target=" & Chr(34) & "BLANK" & Chr(34) & ">" & TextCodeLink & "</a>"
+                Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & " target=" & Chr(34) & "_blank" & Chr(34) & ">" & TextCodeLink & "</a>"
             Else
                 Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & ">" & TextCodeLink & "</a>"
             End If
         Else
             If LinkInNewPage Then
-                Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & " target=" & Chr(34) & "BLANK" & Chr(34) & ">" & TextCodeLink & "</a>"
+                Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & " target=" & Chr(34) & "_blank" & Chr(34) & ">" & TextCodeLink & "</a>"
             Else
                 Return "<a href=" & Chr(34) & DireccionLink & Chr(34) & Space(1) & "style=" & Chr(34) & StyleTextCode & Chr(34) & Space(1) & ">" & TextCodeLink & "</a>"
             End If
@@ -242,7 +242,7 @@ Module HTMLCode
     ''' has rows. Alignment is chosen per section and applies to every cell in it.
     ''' </summary>
     Public Function HTMLTableCode(ByRef ObjetosBodyTabla As MFSFileDataSheetsColumn, ByRef ObjetosHeadTabla As MFSFileDataSheetsColumn, ByRef ObjetosFootTabla As MFSFileDataSheetsColumn, Optional ByVal AlineacionBodyH As HTMLTableAlignPositionHorizontal = HTMLTableAlignPositionHorizontal.ToCenter, Optional ByVal AlineacionBodyV As HTMLTableAlignPositionVertical = HTMLTableAlignPositionVertical.ToCenter, Optional ByVal AlineacionHeadH As HTMLTableAlignPositionHorizontal = HTMLTableAlignPositionHorizontal.ToCenter, Optional ByVal AlineacionHeadV As HTMLTableAlignPositionVertical = HTMLTableAlignPositionVertical.ToCenter, Optional ByVal AlineacionFootH As HTMLTableAlignPositionHorizontal = HTMLTableAlignPositionHorizontal.ToCenter, Optional ByVal AlineacionFootV As HTMLTableAlignPositionVertical = HTMLTableAlignPositionVertical.ToCenter, Optional ByVal TituloTabla As String = "", Optional ByVal PosicionTituloTabla As HTMLTableCaptionPosition = HTMLTableCaptionPosition.ToTop, Optional ByVal WidthTabla As Integer = 0, Optional ByVal HeightTabla As Integer = 0, Optional ByVal BorderTabla As Integer = 1) As String
-        ' Runtime errors, such as a Nothing table argument or a Nothing Column array, do not leave
+        ' A section whose Column array is Nothing is left out. Other runtime errors do not leave
         ' this function. Execution continues with the next statement, and the text accumulated so
         ' far in the function's own name is what gets returned.
         On Error Resume Next
@@ -285,7 +285,7 @@ Module HTMLCode
         ' Column is read as having one spare trailing slot: rows 0 to UBound-1 are written and the
         ' last slot is never emitted. Example: UBound 3 writes rows 0, 1 and 2, UBound 1 writes
         ' only row 0, and UBound 0 leaves the whole TFOOT out.
-        If UBound(ObjetosFootTabla.Column) > 0 Then
+        If Not ObjetosFootTabla.Column Is Nothing AndAlso UBound(ObjetosFootTabla.Column) > 0 Then
 
             ' The footer is written before the header and body. Browsers still draw TFOOT rows at
             ' the bottom of the table.
@@ -383,7 +383,7 @@ Module HTMLCode
         End If
 
         ' Same row rule as the footer: rows 0 to UBound-1, and no THEAD at all when UBound is 0.
-        If UBound(ObjetosHeadTabla.Column) > 0 Then
+        If Not ObjetosHeadTabla.Column Is Nothing AndAlso UBound(ObjetosHeadTabla.Column) > 0 Then
             HTMLTableCode &= vbNewLine & "<THEAD>" & vbNewLine
             Select Case AlineacionHeadV
                 Case HTMLTableAlignPositionVertical.ToCenter
@@ -473,7 +473,7 @@ Module HTMLCode
 
         End If
         ' Same row rule as the footer: rows 0 to UBound-1, and no TBODY at all when UBound is 0.
-        If UBound(ObjetosBodyTabla.Column) > 0 Then
+        If Not ObjetosBodyTabla.Column Is Nothing AndAlso UBound(ObjetosBodyTabla.Column) > 0 Then
             HTMLTableCode &= vbNewLine & "<TBODY>" & vbNewLine
 
             Select Case AlineacionBodyV
