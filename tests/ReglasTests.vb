@@ -8,10 +8,8 @@ Public Class ReglasTests
     <Fact>
     Sub LosNombresLibresSeNumeranDesdeElPrimero()
         Dim Carpeta As String = MFS.RepairFolderPath(Fotos)
-        ' FreeFolderPath reads Err without a handler of its own; its callers clear it first with
-        ' On Error Resume Next.
-        Err.Clear()
         Assert.Equal(Carpeta, MFS.RepairFolderPath(Carpeta))
+        Assert.Null(MFS.FreeFolderPath(Carpeta & "falta", "Proyecto"))
         Assert.Equal(Carpeta & "Proyecto", MFS.FreeFolderPath(Carpeta, "Proyecto"))
         IO.Directory.CreateDirectory(Carpeta & "Proyecto")
         IO.Directory.CreateDirectory(Carpeta & "Proyecto1")
@@ -19,6 +17,14 @@ Public Class ReglasTests
         Assert.Equal(Carpeta & "Pagina.bmp", MFS.FreeFilePath(Fotos, "bmp", "Pagina"))
         IO.File.WriteAllText(Carpeta & "Pagina.bmp", "")
         Assert.Equal(Carpeta & "Pagina1.bmp", MFS.FreeFilePath(Carpeta, "bmp", "Pagina"))
+    End Sub
+
+    <Fact>
+    Sub UnaCarpetaSeCreaConLasQueLeFaltanPorEncima()
+        Dim Carpeta As String = IO.Path.Combine(Fotos, "PhotoOrdered", "Proyecto", "Paginas")
+        Assert.True(MFS.FolderCreate(Carpeta))
+        Assert.True(IO.Directory.Exists(Carpeta))
+        Assert.False(MFS.FolderCreate(Carpeta))
     End Sub
 
     <Fact>
@@ -40,6 +46,8 @@ Public Class ReglasTests
         Assert.Equal(7, Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\ColorRed"))
         Assert.True(Regedit.DeleteKey("HKEY_CURRENT_USER\Software\PhotoOrdered\ColorRed"))
         Assert.False(Regedit.ExistKey("HKEY_CURRENT_USER\Software\PhotoOrdered\ColorRed"))
+        Regedit.WriteKey("HKEY_CURRENT_USER\Software\PhotoOrdered\Recientes", {"uno", "dos"}, Regedit.RegistryKeyTypes.RegMultiSZ)
+        Assert.Equal({"uno", "dos"}, Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\PhotoOrdered", "Recientes", Nothing))
     End Sub
 
 End Class
