@@ -123,12 +123,10 @@ Public Class FormNuevaPagina
         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(SubImagen.Image)
         Dim p As New System.Drawing.Pen(Color.Black, 1)
         Dim b As New System.Drawing.SolidBrush(ColorSeleccionado.BackColor)
-        ' totalsubitems and totalelementos hold a cell's width and height. numeroprimer and
-        ' numerosegundo hold the x and y being drawn at.
-        Dim totalsubitems As Integer = 0
-        Dim totalelementos As Integer = 0
-        Dim numeroprimer As Integer = 0
-        Dim numerosegundo As Integer = 0
+        Dim AnchoCelda As Integer = 0
+        Dim AltoCelda As Integer = 0
+        Dim PosicionX As Integer = 0
+        Dim PosicionY As Integer = 0
         If OptHorizontal.Checked = True Then
             ' Paints the background white, so the page does not show the new bitmap's initial
             ' contents.
@@ -159,42 +157,42 @@ Public Class FormNuevaPagina
                         ' 354 - 150 = 204.
                         If Foto.Height > 708 Or Foto.Width > 1102 Then
                             Foto = Grafico.CambiarTamano(Foto, 1102, 708)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalelementos = 708
-                            totalsubitems = 1102
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = 708
+                            AnchoCelda = 1102
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
                         ' The position is reset so the caption sits at the cell's top-left corner
                         ' instead of the centred photo position.
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         ' Portrait swaps the limits to 708 wide by 1102 tall.
                         If Foto.Width > 708 Or Foto.Height > 1102 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, 1102)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalsubitems = 708
-                            totalelementos = 1102
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = 708
+                            AltoCelda = 1102
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
 
                 Case 1
@@ -205,42 +203,42 @@ Public Class FormNuevaPagina
                         ' 708 tall. The second cell starts at x = 541 + 30 = 571.
                         If Foto.Height > 708 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, 708)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalelementos = 708
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = 708
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > 708 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, 708)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numeroprimer = (1102 - 20) / 2 + 30
-                            numerosegundo = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionX = (1102 - 20) / 2 + 30
+                            PosicionY = 10
                         Else
-                            totalelementos = 708
-                            totalsubitems = (1102 - 20) / 2
+                            AltoCelda = 708
+                            AnchoCelda = (1102 - 20) / 2
                             ' Centring in the right-hand cell adds 571, and the Integer assignment
                             ' rounds. For example, a 400-wide photo gives 270.5 - 200 + 571 =
                             ' 641.5, stored as 642.
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numeroprimer = (1102 - 20) / 2 + 30
-                        numerosegundo = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionX = (1102 - 20) / 2 + 30
+                        PosicionY = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
@@ -248,39 +246,39 @@ Public Class FormNuevaPagina
                         ' tall, and the second starts at y = 571.
                         If Foto.Width > 708 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalsubitems = 708
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = 708
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > 708 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (1102 - 20) / 2 + 30
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (1102 - 20) / 2 + 30
+                            PosicionX = 10
                         Else
-                            totalsubitems = 708
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AnchoCelda = 708
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numeroprimer = 10
-                        numerosegundo = (1102 - 20) / 2 + 30
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionX = 10
+                        PosicionY = (1102 - 20) / 2 + 30
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
 
 
@@ -293,60 +291,60 @@ Public Class FormNuevaPagina
                         ' = 344 + 30 = 374.
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numeroprimer = 10
-                        numerosegundo = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionX = 10
+                        PosicionY = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = (1102 - 20) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = (1102 - 20) / 2 + 30
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = (1102 - 20) / 2 + 30 + 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = (1102 - 20) / 2 + 30 + 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > 1102 Then
                             Foto = Grafico.CambiarTamano(Foto, 1102, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (728 - 40) / 2 + 30
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (728 - 40) / 2 + 30
+                            PosicionX = 10
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = 1102
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = 1102
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
                             ' Centred in the bottom band. For example, 600 x 300 gives x = 551 -
                             ' 300 = 251 and y = 172 - 150 + 374 = 396.
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (728 - 40) / 2 + 30
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (728 - 40) / 2 + 30
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
@@ -354,58 +352,58 @@ Public Class FormNuevaPagina
                         ' 708 wide starting at y = 571.
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = (728 - 40) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = (728 - 40) / 2 + 30
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = (728 - 40) / 2 + 30
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = (728 - 40) / 2 + 30
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Width > 708 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, 708, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (1102 - 20) / 2 + 30
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (1102 - 20) / 2 + 30
+                            PosicionX = 10
                         Else
-                            totalsubitems = 708
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AnchoCelda = 708
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (1102 - 20) / 2 + 30
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (1102 - 20) / 2 + 30
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
 
 
@@ -417,77 +415,77 @@ Public Class FormNuevaPagina
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numeroprimer = 10
-                        numerosegundo = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionX = 10
+                        PosicionY = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = (1102 - 20) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = (1102 - 20) / 2 + 30
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = (1102 - 20) / 2 + 30 + 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = (1102 - 20) / 2 + 30 + 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (728 - 40) / 2 + 30
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (728 - 40) / 2 + 30
+                            PosicionX = 10
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (728 - 40) / 2 + 30
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (728 - 40) / 2 + 30
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         If Foto.Height > (728 - 40) / 2 Or Foto.Width > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (1102 - 20) / 2, (728 - 40) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (728 - 40) / 2 + 30
-                            numeroprimer = (1102 - 20) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (728 - 40) / 2 + 30
+                            PosicionX = (1102 - 20) / 2 + 30
                         Else
-                            totalelementos = (728 - 40) / 2
-                            totalsubitems = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AltoCelda = (728 - 40) / 2
+                            AnchoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (728 - 40) / 2 + 30
-                        numeroprimer = (1102 - 20) / 2 + 30
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (728 - 40) / 2 + 30
+                        PosicionX = (1102 - 20) / 2 + 30
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         ' Portrait four uses 344 x 541 cells, with corners at x 10 or 374 and y 10
                         ' or 571.
@@ -495,77 +493,77 @@ Public Class FormNuevaPagina
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = 10
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = 10
-                            numeroprimer = (728 - 40) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = 10
+                            PosicionX = (728 - 40) / 2 + 30
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = 10
-                        numeroprimer = (728 - 40) / 2 + 30
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = 10
+                        PosicionX = (728 - 40) / 2 + 30
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (1102 - 20) / 2 + 30
-                            numeroprimer = 10
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (1102 - 20) / 2 + 30
+                            PosicionX = 10
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (1102 - 20) / 2 + 30
-                        numeroprimer = 10
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (1102 - 20) / 2 + 30
+                        PosicionX = 10
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         If Foto.Width > (728 - 40) / 2 Or Foto.Height > (1102 - 20) / 2 Then
                             Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 20) / 2)
-                            totalsubitems = Foto.Width
-                            totalelementos = Foto.Height
-                            numerosegundo = (1102 - 20) / 2 + 30
-                            numeroprimer = (728 - 40) / 2 + 30
+                            AnchoCelda = Foto.Width
+                            AltoCelda = Foto.Height
+                            PosicionY = (1102 - 20) / 2 + 30
+                            PosicionX = (728 - 40) / 2 + 30
                         Else
-                            totalsubitems = (728 - 40) / 2
-                            totalelementos = (1102 - 20) / 2
-                            numeroprimer = (totalsubitems / 2) - (Foto.Width / 2) + (30 + totalsubitems)
-                            numerosegundo = (totalelementos / 2) - (Foto.Height / 2) + (30 + totalelementos)
+                            AnchoCelda = (728 - 40) / 2
+                            AltoCelda = (1102 - 20) / 2
+                            PosicionX = (AnchoCelda / 2) - (Foto.Width / 2) + (30 + AnchoCelda)
+                            PosicionY = (AltoCelda / 2) - (Foto.Height / 2) + (30 + AltoCelda)
                         End If
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, Foto.Width, Foto.Height)
-                        numerosegundo = (1102 - 20) / 2 + 30
-                        numeroprimer = (728 - 40) / 2 + 30
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, Foto.Width, Foto.Height)
+                        PosicionY = (1102 - 20) / 2 + 30
+                        PosicionX = (728 - 40) / 2 + 30
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
 
                 Case 4
@@ -576,92 +574,92 @@ Public Class FormNuevaPagina
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height
-                        g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height
+                        g.DrawImage(Foto, 10, 10, AnchoCelda, AltoCelda)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 10
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 10
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, 728 - 40)
-                        totalsubitems = Foto.Width - 50
-                        totalelementos = Foto.Height
-                        numeroprimer = 50 + Foto.Width * 2
-                        numerosegundo = 10
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width - 50
+                        AltoCelda = Foto.Height
+                        PosicionX = 50 + Foto.Width * 2
+                        PosicionY = 10
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        totalsubitems = Foto.Width - 20
-                        totalelementos = Foto.Height - 20
-                        numeroprimer = 10
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width - 20
+                        AltoCelda = Foto.Height - 20
+                        PosicionX = 10
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        totalsubitems = Foto.Width - 20
-                        totalelementos = Foto.Height - 20
-                        g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
+                        AnchoCelda = Foto.Width - 20
+                        AltoCelda = Foto.Height - 20
+                        g.DrawImage(Foto, 10, 10, AnchoCelda, AltoCelda)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 10
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 10
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, 728 - 40, (1102 - 40) / 3)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height - 50
-                        numeroprimer = 10
-                        numerosegundo = 50 + Foto.Height * 2
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height - 50
+                        PosicionX = 10
+                        PosicionY = 50 + Foto.Height * 2
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        totalsubitems = Foto.Width - 20
-                        totalelementos = Foto.Height - 20
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 10
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width - 20
+                        AltoCelda = Foto.Height - 20
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 10
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
 
                         Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
                 Case Else
                     ' Six photos form a 3 x 2 grid with target cells of 354 x 344. With full-size
@@ -671,107 +669,107 @@ Public Class FormNuevaPagina
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height
-                        g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height
+                        g.DrawImage(Foto, 10, 10, AnchoCelda, AltoCelda)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 10
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 10
                         ' Drawn at the width and height stored from the first photo, not at this
                         ' photo's own size.
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height
-                        numeroprimer = 50 + Foto.Width * 2
-                        numerosegundo = 10
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height
+                        PosicionX = 50 + Foto.Width * 2
+                        PosicionY = 10
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height
-                        numeroprimer = 10
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height
+                        PosicionX = 10
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(5).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (1102 - 40) / 3, (728 - 40) / 2)
-                        numeroprimer = 50 + Foto.Width * 2
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(5).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 50 + Foto.Width * 2
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(5).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     Else
                         ' Portrait six uses 2 columns by 3 rows of 344 x 354 cells. x is 10 or
                         ' 374, and y is 10, 384 or 758.
                         Foto = Cargar(Listado.Items(0).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        totalsubitems = Foto.Width
-                        totalelementos = Foto.Height
-                        g.DrawImage(Foto, 10, 10, totalsubitems, totalelementos)
+                        AnchoCelda = Foto.Width
+                        AltoCelda = Foto.Height
+                        g.DrawImage(Foto, 10, 10, AnchoCelda, AltoCelda)
                         If OptTitulo.Checked = True Then g.DrawString(Listado.Items(0).Text, TamanoFuente.Font, b, 10, 10)
 
 
                         Foto = Cargar(Listado.Items(1).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 10
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 10
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(1).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(2).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 10
-                        numerosegundo = 50 + Foto.Height * 2
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 10
+                        PosicionY = 50 + Foto.Height * 2
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(2).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(3).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 10
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 10
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(3).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(4).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 30 + Foto.Height
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 30 + Foto.Height
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(4).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
 
                         Foto = Cargar(Listado.Items(5).SubItems(1).Text)
 
                         Foto = Grafico.CambiarTamano(Foto, (728 - 40) / 2, (1102 - 40) / 3)
-                        numeroprimer = 30 + Foto.Width
-                        numerosegundo = 50 + Foto.Height * 2
-                        g.DrawImage(Foto, numeroprimer, numerosegundo, totalsubitems, totalelementos)
-                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(5).Text, TamanoFuente.Font, b, numeroprimer, numerosegundo)
+                        PosicionX = 30 + Foto.Width
+                        PosicionY = 50 + Foto.Height * 2
+                        g.DrawImage(Foto, PosicionX, PosicionY, AnchoCelda, AltoCelda)
+                        If OptTitulo.Checked = True Then g.DrawString(Listado.Items(5).Text, TamanoFuente.Font, b, PosicionX, PosicionY)
                     End If
             End Select
             Foto.Dispose()
@@ -786,12 +784,12 @@ Public Class FormNuevaPagina
             ' starts at 561 - 100 = 461.
             FuenteTitulo.AutoSize = True
             FuenteTitulo.Text = TituloPagina.Text
-            numerosegundo = 5
+            PosicionY = 5
             If OptHorizontal.Checked = True Then
-                numeroprimer = (1122 / 2) - (FuenteTitulo.Width / 2)
+                PosicionX = (1122 / 2) - (FuenteTitulo.Width / 2)
 
             Else
-                numeroprimer = (728 / 2) - (FuenteTitulo.Width / 2)
+                PosicionX = (728 / 2) - (FuenteTitulo.Width / 2)
 
             End If
 
@@ -799,7 +797,7 @@ Public Class FormNuevaPagina
             ' the title colour.
             b.Dispose()
             b = New System.Drawing.SolidBrush(ColorTitulo.BackColor)
-            g.DrawString(TituloPagina.Text, FuenteTitulo.Font, b, numeroprimer, numerosegundo)
+            g.DrawString(TituloPagina.Text, FuenteTitulo.Font, b, PosicionX, PosicionY)
 
         End If
 
@@ -810,15 +808,15 @@ Public Class FormNuevaPagina
             FuentePie.AutoSize = True
             FuentePie.Text = PiePagina.Text
             If OptHorizontal.Checked = True Then
-                numeroprimer = (1122 / 2) - (FuentePie.Width / 2)
-                numerosegundo = 728 - (FuentePie.Height + 5)
+                PosicionX = (1122 / 2) - (FuentePie.Width / 2)
+                PosicionY = 728 - (FuentePie.Height + 5)
             Else
-                numeroprimer = (728 / 2) - (FuentePie.Width / 2)
-                numerosegundo = 1122 - (FuentePie.Height + 5)
+                PosicionX = (728 / 2) - (FuentePie.Width / 2)
+                PosicionY = 1122 - (FuentePie.Height + 5)
             End If
             b.Dispose()
             b = New System.Drawing.SolidBrush(ColorPie.BackColor)
-            g.DrawString(PiePagina.Text, FuentePie.Font, b, numeroprimer, numerosegundo)
+            g.DrawString(PiePagina.Text, FuentePie.Font, b, PosicionX, PosicionY)
 
         End If
 
