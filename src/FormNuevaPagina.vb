@@ -848,7 +848,7 @@ Public Class FormNuevaPagina
             ' Setting TituloPagina.Text and PiePagina.Text below fires their TextChanged handlers.
             ' Without this flag, the title assignment would call GuardarColoryFuente while
             ' PiePagina still holds its designer value, and that would overwrite the stored
-            ' PieTexto before it is read at 1547.
+            ' PieTexto before it is read below.
             Cargando = True
             Dim R As Integer = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\ColorRed"))
             Dim G As Integer = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\ColorGreen"))
@@ -863,10 +863,9 @@ Public Class FormNuevaPagina
             ColorFuente = Color.FromArgb(A, R, G, B)
             ColorSeleccionado.BackColor = ColorFuente
             TamanoFuente.ForeColor = ColorFuente
-            Dim fuente = New Font(NF, TF, SF)
             ' CambiaVistaPrevia draws captions with this label's font, so the label is where the
             ' caption font is kept.
-            TamanoFuente.Font = fuente
+            TamanoFuente.Font = New Font(NF, TF, SF)
             R = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\TituloColorRed"))
             G = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\TituloColorGreen"))
             B = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\TituloColorBlue"))
@@ -879,8 +878,7 @@ Public Class FormNuevaPagina
             ColorTitulo.BackColor = Colort
             ' Drawing uses ColorTitulo.BackColor. The label colour only mirrors it.
             FuenteTitulo.ForeColor = Colort
-            Dim Font2 = New Font(NF, TF, SF)
-            FuenteTitulo.Font = Font2
+            FuenteTitulo.Font = New Font(NF, TF, SF)
             TituloPagina.Text = CStr(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\TituloTexto"))
             R = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\PieColorRed"))
             G = CInt(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\PieColorGreen"))
@@ -892,8 +890,7 @@ Public Class FormNuevaPagina
             Colorp = Color.FromArgb(A, R, G, B)
             ColorPie.BackColor = Colorp
             FuentePie.ForeColor = Colorp
-            Dim font3 = New Font(NF, TF, SF)
-            FuentePie.Font = font3
+            FuentePie.Font = New Font(NF, TF, SF)
             PiePagina.Text = CStr(Regedit.ReadKey("HKEY_CURRENT_USER\Software\PhotoOrdered\PieTexto"))
             ' Cleared only after both texts are loaded, so later typing saves and rebuilds as
             ' usual.
@@ -1238,7 +1235,7 @@ Public Class FormNuevaPagina
         ' The transformed copy is drawn over it at (0,0).
         SubImagenEditable.Image = Funcion.RotarHorizontal(ImagenEditable.Image)
         ' Graphics.FromImage throws for indexed-pixel images. Under On Error Resume Next the
-        ' drawing is then skipped, and the image saved below is the one loaded at 1824.
+        ' drawing is then skipped, and the image saved below is the one loaded above.
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
