@@ -1152,11 +1152,11 @@ Public Class FormNuevaPagina
     Private Sub EditarImagenConPaintToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EditarImagenConPaintToolStripMenuItem.Click
         If Listado.SelectedItems.Count = 0 Then Exit Sub
         On Error Resume Next
-        Dim Comando As String
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         ' The path is quoted so folders with spaces reach Paint as one argument. The page is not
         ' rebuilt here, so Paint's changes appear only after a later rebuild.
-        MFS.FileRunCommand(Me.Handle.ToInt32, "MSPAINT.exe """ & Comando & """")
+        MFS.FileRunCommand(Me.Handle.ToInt32, "MSPAINT.exe """ & RutaFoto & """")
 
     End Sub
 
@@ -1165,20 +1165,20 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         ' The output path is taken before loading. Every edit writes a new file, so the previous
         ' copy is left on disk and only the list item is moved to the new path.
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' ImagenEditable.Image is replaced by the transform's result before the Graphics is
         ' created. The canvas therefore has whatever size Rotar90 returns, and SubImagenEditable's
         ' result is drawn over it at (0,0).
-        SubImagenEditable.Image = Funcion.Rotar90(ImagenEditable.Image)
-        ImagenEditable.Image = Funcion.Rotar90(ImagenEditable.Image)
+        SubImagenEditable.Image = Grafico.Rotar90(ImagenEditable.Image)
+        ImagenEditable.Image = Grafico.Rotar90(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
@@ -1187,7 +1187,7 @@ Public Class FormNuevaPagina
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         ' A nonzero error number counts as True. The message box title shows that number.
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         ' Only the first selected item is edited, even when several are selected in Listado.
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
@@ -1198,23 +1198,23 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' Same sequence as the left rotation, using Rotar270.
-        SubImagenEditable.Image = Funcion.Rotar270(ImagenEditable.Image)
-        ImagenEditable.Image = Funcion.Rotar270(ImagenEditable.Image)
+        SubImagenEditable.Image = Grafico.Rotar270(ImagenEditable.Image)
+        ImagenEditable.Image = Grafico.Rotar270(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1224,16 +1224,16 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' Here the canvas is the loaded image, so the output keeps the original width and height.
         ' The transformed copy is drawn over it at (0,0).
-        SubImagenEditable.Image = Funcion.RotarHorizontal(ImagenEditable.Image)
+        SubImagenEditable.Image = Grafico.RotarHorizontal(ImagenEditable.Image)
         ' Graphics.FromImage throws for indexed-pixel images. Under On Error Resume Next the
         ' drawing is then skipped, and the image saved below is the one loaded above.
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
@@ -1242,7 +1242,7 @@ Public Class FormNuevaPagina
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1252,21 +1252,21 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
-        SubImagenEditable.Image = Funcion.RotarVertical(ImagenEditable.Image)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
+        SubImagenEditable.Image = Grafico.RotarVertical(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1276,23 +1276,23 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' Same load, transform, draw and save sequence as the flips, with ConvertirNegativo as the
         ' transform.
-        SubImagenEditable.Image = Funcion.ConvertirNegativo(ImagenEditable.Image)
+        SubImagenEditable.Image = Grafico.ConvertirNegativo(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1302,21 +1302,21 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
-        SubImagenEditable.Image = Funcion.ConvertirBlancoYNegro(ImagenEditable.Image)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
+        SubImagenEditable.Image = Grafico.ConvertirBlancoYNegro(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1458,22 +1458,22 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' Same sequence, with only the red channel transform applied.
-        SubImagenEditable.Image = Funcion.ConvertirNegativoRojo(ImagenEditable.Image)
+        SubImagenEditable.Image = Grafico.ConvertirNegativoRojo(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1483,21 +1483,21 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
-        SubImagenEditable.Image = Funcion.ConvertirNegativoVerde(ImagenEditable.Image)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
+        SubImagenEditable.Image = Grafico.ConvertirNegativoVerde(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1507,21 +1507,21 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
-        SubImagenEditable.Image = Funcion.ConvertirNegativoAzul(ImagenEditable.Image)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
+        SubImagenEditable.Image = Grafico.ConvertirNegativoAzul(ImagenEditable.Image)
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
         g.Save()
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1531,16 +1531,16 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
         ' FuncionAclarar takes the PictureBox itself rather than an image, so it works on
         ' ImagenEditable directly.
-        Funcion.FuncionAclarar(ImagenEditable)
+        Grafico.FuncionAclarar(ImagenEditable)
         SubImagenEditable.Image = ImagenEditable.Image
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
@@ -1548,7 +1548,7 @@ Public Class FormNuevaPagina
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
@@ -1558,14 +1558,14 @@ Public Class FormNuevaPagina
         On Error Resume Next
         ImagenEditable.Load()
         SubImagenEditable.Load()
-        Dim Comando As String
-        Dim Funcion As New Grafics
-        Comando = Listado.SelectedItems(0).SubItems(1).Text
+        Dim RutaFoto As String
+        Dim Grafico As New Grafics
+        RutaFoto = Listado.SelectedItems(0).SubItems(1).Text
         Dim direccionimagentemp As String = MFS.FreeFilePath(MFS.RepairFolderPath( _
                                                         MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserTemp)) & _
-                                                        "Photo Ordered", "bmp", MFS.FileName(Comando, False))
-        ImagenEditable.Load(Comando)
-        Funcion.FuncionOscurecer(ImagenEditable)
+                                                        "Photo Ordered", "bmp", MFS.FileName(RutaFoto, False))
+        ImagenEditable.Load(RutaFoto)
+        Grafico.FuncionOscurecer(ImagenEditable)
         SubImagenEditable.Image = ImagenEditable.Image
         Dim g As Graphics = Graphics.FromImage(ImagenEditable.Image)
         g.DrawImage(SubImagenEditable.Image, 0, 0)
@@ -1573,7 +1573,7 @@ Public Class FormNuevaPagina
         Err.Clear()
         ImagenEditable.Image.Save(direccionimagentemp, Imaging.ImageFormat.Bmp)
         If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number)
-        Funcion.Close()
+        Grafico.Close()
         Listado.SelectedItems(0).SubItems(1).Text = direccionimagentemp
         CambiaVistaPrevia()
     End Sub
