@@ -1099,35 +1099,35 @@ Public Class FormNuevaPagina
 
         On Error Resume Next
 
-        Dim Tanto As Integer
-        Dim PuntoVoy As ListViewItem
+        Dim Contador As Integer
+        Dim UltimaFoto As ListViewItem
 
         ' SubListado is a hidden scratch list used to build the new order.
         SubListado.Items.Clear()
 
-        Tanto = Listado.Items.Count
-        PuntoVoy = New ListViewItem
-        PuntoVoy.Text = Listado.Items(Tanto - 1).Text
-        PuntoVoy.SubItems.Add(Listado.Items(Tanto - 1).SubItems(1).Text)
+        Contador = Listado.Items.Count
+        UltimaFoto = New ListViewItem
+        UltimaFoto.Text = Listado.Items(Contador - 1).Text
+        UltimaFoto.SubItems.Add(Listado.Items(Contador - 1).SubItems(1).Text)
         ' The last item goes in first. It is a new ListViewItem because a ListViewItem can belong
         ' to only one ListView at a time.
-        SubListado.Items.Add(PuntoVoy)
+        SubListado.Items.Add(UltimaFoto)
 
-        Tanto = 0
-        For Each Punto As ListViewItem In Listado.Items
+        Contador = 0
+        For Each Elemento As ListViewItem In Listado.Items
             ' Skips the last item, which was already placed at the front.
-            If Tanto < Listado.Items.Count - 1 Then
-                SubListado.Items.Add(Punto.Clone)
+            If Contador < Listado.Items.Count - 1 Then
+                SubListado.Items.Add(Elemento.Clone)
             End If
-            Tanto += 1
+            Contador += 1
         Next
 
         Listado.Items.Clear()
 
         ' Items are cloned again for the same reason, since the originals now belong to
         ' SubListado.
-        For Each Punto As ListViewItem In SubListado.Items
-            Listado.Items.Add(Punto.Clone)
+        For Each Elemento As ListViewItem In SubListado.Items
+            Listado.Items.Add(Elemento.Clone)
         Next
 
         CambiaVistaPrevia()
