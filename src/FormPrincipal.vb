@@ -40,10 +40,10 @@ Public Class FormPrincipal
         If TemporalFolder = Nothing Then
             TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
             MFS.FolderCreate(TemporalFolder)
-            Dim servidorDir As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
-            LabelDireccionProyecto.Text = servidorDir.Path
-            Me.Text = "Photo Ordered " & "(" & servidorDir.Name & ")"
-            servidorDir = Nothing
+            Dim CarpetaProyecto As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
+            LabelDireccionProyecto.Text = CarpetaProyecto.Path
+            Me.Text = "Photo Ordered " & "(" & CarpetaProyecto.Name & ")"
+            CarpetaProyecto = Nothing
         End If
 
         NombreArchivo = MFS.FreeFilePath(TemporalFolder, "bmp", "Pagina")
@@ -119,10 +119,10 @@ Public Class FormPrincipal
         If TemporalFolder = Nothing Then
             TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
             MFS.FolderCreate(TemporalFolder)
-            Dim servidorDir As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
-            LabelDireccionProyecto.Text = servidorDir.Path
-            Me.Text = "Photo Ordered " & "(" & servidorDir.Name & ")"
-            servidorDir = Nothing
+            Dim CarpetaProyecto As Scripting.Folder = MFS.FSO.GetFolder(TemporalFolder)
+            LabelDireccionProyecto.Text = CarpetaProyecto.Path
+            Me.Text = "Photo Ordered " & "(" & CarpetaProyecto.Name & ")"
+            CarpetaProyecto = Nothing
         End If
         '------------------------------------------------------------------
         DialogoAbrir.Filter = "Archivo de Imagen ( *.bmp )|*.bmp|Archivo de Imagen Comprimida ( *.png )|*.png|Archivo de Imagen Comprimida ( *.jpg )|*.jpg|Archivo de Imagen Comprimida ( *.jpeg )|*.jpeg|Archivos de Imagen Comprimida ( *.gif )|*.gif"
@@ -281,13 +281,9 @@ Public Class FormPrincipal
 
         On Error Resume Next
 
-        Dim lngMe As System.IntPtr
-
         If TemporalFolder <> Nothing Then
 
-            lngMe = Me.Handle
-
-            MFS.FileRunCommand(lngMe.ToInt32(), "explorer.exe " & Chr(34) & TemporalFolder & Chr(34))
+            MFS.FileRunCommand(Me.Handle.ToInt32(), "explorer.exe " & Chr(34) & TemporalFolder & Chr(34))
 
         Else
             If Listado.Items.Count() = 0 Then
@@ -299,9 +295,7 @@ Public Class FormPrincipal
                     TemporalFolder = MFS.FreeFolderPath(MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & IO.Path.DirectorySeparatorChar, "Proyecto")
                     MFS.FolderCreate(TemporalFolder)
 
-                    lngMe = Me.Handle
-
-                    MFS.FileRunCommand(lngMe.ToInt32(), "explorer.exe " & Chr(34) & TemporalFolder & Chr(34))
+                    MFS.FileRunCommand(Me.Handle.ToInt32(), "explorer.exe " & Chr(34) & TemporalFolder & Chr(34))
 
                 End If
             End If
@@ -314,12 +308,7 @@ Public Class FormPrincipal
 
         On Error Resume Next
 
-        Dim lngMe As System.IntPtr
-
-
-        lngMe = Me.Handle
-
-        MFS.FileRunCommand(lngMe.ToInt32(), "explorer.exe " & Chr(34) & MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & Chr(34))
+        MFS.FileRunCommand(Me.Handle.ToInt32(), "explorer.exe " & Chr(34) & MFS.RepairFolderPath(MFS.SpecialDirectory(MFS.MFSSpecialDirectory.UserMyDocs)) & "PhotoOrdered" & Chr(34))
     End Sub
 
     Private Sub Paso1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Paso1.Enter
