@@ -21,7 +21,7 @@ Public Class FormPrincipal
     ''' Index of the page PD_PrintPage draws next, shared between the print button and the page
     ''' handler.
     ''' </summary>
-    Dim Manejador As Integer
+    Dim IndicePagina As Integer
 
     Private Sub CrearNuevaPagina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CrearNuevaPagina.Click
 
@@ -206,27 +206,27 @@ Public Class FormPrincipal
 
             ReDim Imagenes(0 To Listado.Items.Count() - 1)
 
-            Manejador = 0
+            IndicePagina = 0
 
             For Each Elemento In Listado.Items
 
                 ' The same counter fills the array, so it must be reset to 0 before printing
                 ' starts.
                 Err.Clear()
-                Imagenes(Manejador) = Image.FromFile(Elemento.SubItems(1).Text)
+                Imagenes(IndicePagina) = Image.FromFile(Elemento.SubItems(1).Text)
                 ' A page that cannot be read stops the job before anything is printed.
                 If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.Critical, Err.Number) : Exit Sub
-                Manejador = Manejador + 1
+                IndicePagina = IndicePagina + 1
 
             Next
 
             PrinterDoc.DocumentName = MFS.FSO.GetFolder(TemporalFolder).Name & " de Photo Ordered"
             EventosProyecto.Text() = "Imprimiendo Documento..."
 
-            Manejador = 0
+            IndicePagina = 0
 
             ' Print raises PrintPage once per page until HasMorePages is False. Each call draws
-            ' Imagenes(Manejador).
+            ' Imagenes(IndicePagina).
             PrinterDoc.Print()
             EventosProyecto.Text() = "Documento Imprimido"
             BarraProceso.Value() = 0
@@ -243,33 +243,33 @@ Public Class FormPrincipal
         ' The bar runs from 0 to the last index, so it is full on the last page.
         BarraProceso.Maximum = UBound(Imagenes)
         BarraProceso.Minimum = 0
-        BarraProceso.Value = Manejador
+        BarraProceso.Value = IndicePagina
 
         ' Each image is turned to match the paper. For example, a 1600x1200 photo on portrait
         ' paper is rotated to 1200x1600 and then drawn at 784x1132.
         If Not PD.DefaultPageSettings.Landscape Then
-            SubImagen.Image = Imagenes(Manejador)
-            If Imagenes(Manejador).Width > Imagenes(Manejador).Height Then
-                SubImagen.Image = Grafico.Rotar270(Imagenes(Manejador))
+            SubImagen.Image = Imagenes(IndicePagina)
+            If Imagenes(IndicePagina).Width > Imagenes(IndicePagina).Height Then
+                SubImagen.Image = Grafico.Rotar270(Imagenes(IndicePagina))
             End If
-            Imagenes(Manejador) = Grafico.CambiarTamano(SubImagen.Image, 784, 1132)
+            Imagenes(IndicePagina) = Grafico.CambiarTamano(SubImagen.Image, 784, 1132)
             ' In the default page units of a print Graphics (hundredths of an inch), this is 7.84
             ' by 11.32 inches, offset 0.20 inch from the left and PosicionTop from the top.
-            e.Graphics.DrawImage(Imagenes(Manejador), 20, PosicionTop, 784, 1132)
+            e.Graphics.DrawImage(Imagenes(IndicePagina), 20, PosicionTop, 784, 1132)
         Else
-            SubImagen.Image = Imagenes(Manejador)
-            If Imagenes(Manejador).Width < Imagenes(Manejador).Height Then
-                SubImagen.Image = Grafico.Rotar270(Imagenes(Manejador))
+            SubImagen.Image = Imagenes(IndicePagina)
+            If Imagenes(IndicePagina).Width < Imagenes(IndicePagina).Height Then
+                SubImagen.Image = Grafico.Rotar270(Imagenes(IndicePagina))
             End If
-            Imagenes(Manejador) = Grafico.CambiarTamano(SubImagen.Image, 1132, 784)
-            e.Graphics.DrawImage(Imagenes(Manejador), 20, PosicionTop, 1132, 784)
+            Imagenes(IndicePagina) = Grafico.CambiarTamano(SubImagen.Image, 1132, 784)
+            e.Graphics.DrawImage(Imagenes(IndicePagina), 20, PosicionTop, 1132, 784)
         End If
         ' The counter moves on only while pages remain, so it stays on the last index after the
         ' final page.
-        If Manejador < UBound(Imagenes) Then
+        If IndicePagina < UBound(Imagenes) Then
             e.HasMorePages = True
-            Manejador = Manejador + 1
-            EventosProyecto.Text() = "Creando Pagina " & Manejador
+            IndicePagina = IndicePagina + 1
+            EventosProyecto.Text() = "Creando Pagina " & IndicePagina
         Else
             e.HasMorePages = False
         End If
