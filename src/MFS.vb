@@ -588,7 +588,6 @@ Module MFS
 
         Dim TmpLeft As String
         Dim StrTmp As String
-        Dim HexTmp As String
 
         HexTextToText = vbNullString
 
@@ -597,15 +596,12 @@ Module MFS
         On Error Resume Next
 
         StrTmp = vbNullString
-        HexTmp = vbNullString
 
         Do Until HexStrings = vbNullString
 
             TmpLeft = Left(HexStrings, 2)
 
-            HexTmp = StrTmp & CharByHex(TmpLeft)
-
-            StrTmp = HexTmp
+            StrTmp = StrTmp & CharByHex(TmpLeft)
 
             HexStrings = Right(HexStrings, Len(HexStrings) - 2)
 
@@ -1133,12 +1129,9 @@ Module MFS
     ''' </summary>
     Public Function SpecialDirectory(Optional TypeDirectory As MFSSpecialDirectory = MFSSpecialDirectory.UserDesktop) As String
 
-        Dim ObjFolder As Object
         Dim FSO As Object
         Dim Shell As Object
         Dim StrTmp As String
-        Dim StrTeti As String
-        Dim StrTiti As String
 
         On Error Resume Next
 
@@ -1171,9 +1164,7 @@ Module MFS
 
                 ' In a 32-bit process on 64-bit Windows, this variable names the 32-bit Program
                 ' Files folder.
-                StrTiti = Environment.GetEnvironmentVariable("ProgramFiles")
-
-                StrTmp = StrTiti
+                StrTmp = Environment.GetEnvironmentVariable("ProgramFiles")
 
             Case MFSSpecialDirectory.UserRecent
 
