@@ -1143,22 +1143,20 @@ Module MFS
 
             Case MFSSpecialDirectory.WindowsDirectory
 
-                ' GetSpecialFolder takes 0 for the Windows folder, 1 for the system folder and 2
-                ' for the temp folder.
-                StrTmp = FSO.GetSpecialFolder(Cero).Path
+                StrTmp = FSO.GetSpecialFolder(Scripting.SpecialFolderConst.WindowsFolder).Path
 
             Case MFSSpecialDirectory.System32Directory
 
-                StrTmp = FSO.GetSpecialFolder(Uno).Path
+                StrTmp = FSO.GetSpecialFolder(Scripting.SpecialFolderConst.SystemFolder).Path
 
             Case MFSSpecialDirectory.UserTemp
 
-                StrTmp = FSO.GetSpecialFolder(2).Path
+                StrTmp = FSO.GetSpecialFolder(Scripting.SpecialFolderConst.TemporaryFolder).Path
 
             Case MFSSpecialDirectory.RootDrivePath
 
                 ' The first three characters of the Windows folder, such as "C:\".
-                StrTmp = Left(FSO.GetSpecialFolder(Cero).Path, 3)
+                StrTmp = Left(FSO.GetSpecialFolder(Scripting.SpecialFolderConst.WindowsFolder).Path, 3)
 
             Case MFSSpecialDirectory.ProgramFiles
 
