@@ -926,7 +926,7 @@ Module MFS
 
     Public Function StringParentFolder(FileOrFolderPath As String) As String
 
-        Dim DirectoryParent As String
+        Dim LastPart As String
 
         If FileOrFolderPath = vbNullString Then
 
@@ -947,9 +947,9 @@ Module MFS
         ' Takes the tail from the last backslash on, backslash included. For "C:\a\b.txt" the tail
         ' is "\b.txt", which leaves "C:\a" with no trailing backslash. A path with no backslash is
         ' returned whole.
-        DirectoryParent = ToPositionWord(FileOrFolderPath, ContraBarra, MFSStringsDirection.ToLeft, True)
+        LastPart = ToPositionWord(FileOrFolderPath, ContraBarra, MFSStringsDirection.ToLeft, True)
 
-        StringParentFolder = Left(FileOrFolderPath, Len(FileOrFolderPath) - Len(DirectoryParent))
+        StringParentFolder = Left(FileOrFolderPath, Len(FileOrFolderPath) - Len(LastPart))
 
     End Function
 

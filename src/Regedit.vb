@@ -238,10 +238,10 @@ Module Regedit
         ElseIf Len(FileOrFolderPath) < 4 Then
             Return FileOrFolderPath
         Else
-            Dim i As String = ToPositionWord(FileOrFolderPath, "\", RegeditStringsDirection.ToRight)
+            Dim LastPart As String = ToPositionWord(FileOrFolderPath, "\", RegeditStringsDirection.ToRight)
             ' Cuts off the last "\" and everything after it. For "C:\a\b.txt" (length 10) the tail
             ' "\b.txt" has length 6, leaving "C:\a" with no trailing backslash.
-            Return Left(FileOrFolderPath, Len(FileOrFolderPath) - Len(i))
+            Return Left(FileOrFolderPath, Len(FileOrFolderPath) - Len(LastPart))
         End If
     End Function
     Public Function DeleteFolder(ByVal RegPath As String) As Boolean
