@@ -108,13 +108,11 @@ Module Regedit
     End Function
     Public Function ExistKey(ByVal KeyPath As String) As Boolean
         On Error Resume Next
-        ' This local named Err hides the Err object, so the check below must use Information.Err.
-        Dim Err
         Dim ObjShell = CreateObject("WScript.Shell")
-        Err = ObjShell.RegRead(KeyPath)
+        ObjShell.RegRead(KeyPath)
         ' True only when RegRead raised no error. WSH reads a key's default value when the path
         ' ends in "\" and reads a named value otherwise.
-        If Information.Err.Number = Nothing Then ExistKey = True
+        If Err.Number = Nothing Then ExistKey = True
         ObjShell = Nothing
     End Function
     Public Function ParameterNameKey(ByVal RegParameterA As Regedit.RegistryParameter) As String
