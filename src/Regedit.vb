@@ -1,6 +1,6 @@
 Module Regedit
 #Region "Registry Delete , Create Folder"
-    Private lenght As Long, i As Integer
+    Private Position As Long, i As Integer
     ''' <summary>
     ''' Return String Sub Folders Key
     ''' </summary>
@@ -203,13 +203,13 @@ Module Regedit
         If Direction = RegeditStringsDirection.ToLeft Then
             ' The match is case-insensitive. For "abc\def" and "\" the position is 4, so the
             ' result is "abc\", or "abc" when the word is excluded.
-            lenght = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
+            Position = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                lenght = lenght - 1
-                ToPositionWord = Left(TextStrings, lenght)
+                Position = Position - 1
+                ToPositionWord = Left(TextStrings, Position)
             Else
-                If lenght > 0 Then lenght = lenght + Len(WordStrings) - 1
-                ToPositionWord = Left(TextStrings, lenght)
+                If Position > 0 Then Position = Position + Len(WordStrings) - 1
+                ToPositionWord = Left(TextStrings, Position)
             End If
         ElseIf Direction = RegeditStringsDirection.ToRight Then
             ' Reversing both strings makes InStr find the last match. For "C:\a\b.txt" and "\",
@@ -217,13 +217,13 @@ Module Regedit
             ' word is excluded.
             TextStrings = StrReverse(TextStrings)
             WordStrings = StrReverse(WordStrings)
-            lenght = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
+            Position = InStr(1, TextStrings, WordStrings, CompareMethod.Text)
             If IncludedWord = False Then
-                lenght = lenght - 1
-                ToPositionWord = StrReverse(Left(TextStrings, lenght))
+                Position = Position - 1
+                ToPositionWord = StrReverse(Left(TextStrings, Position))
             Else
-                If lenght > 0 Then lenght = lenght + Len(WordStrings) - 1
-                ToPositionWord = StrReverse(Left(TextStrings, lenght))
+                If Position > 0 Then Position = Position + Len(WordStrings) - 1
+                ToPositionWord = StrReverse(Left(TextStrings, Position))
             End If
         End If
     End Function
