@@ -117,17 +117,13 @@ Module Machine
     ''Bloquea el ordenador ''Funciona !!
     Public Sub BloquedMachine(ByRef HandleInt As Integer)
         On Error Resume Next
-        Dim Function_ As String
-        Function_ = "rundll32.exe user32.dll,LockWorkStation"
-        Call MFS.FileRunCommand(HandleInt, Function_)
+        Call MFS.FileRunCommand(HandleInt, "rundll32.exe user32.dll,LockWorkStation")
     End Sub
 
     Public Sub CloseSesionMachine(ByRef HandleInt As Integer)
         On Error Resume Next ''Funciona !!
-        Dim Funcion_ As String
         ' /l signs out the current user at once.
-        Funcion_ = "shutdown.exe /l "
-        Call MFS.FileRunCommand(HandleInt, Funcion_)
+        Call MFS.FileRunCommand(HandleInt, "shutdown.exe /l ")
     End Sub
 
     Public Sub SuspendMachine(ByRef HandleInt As Integer)
