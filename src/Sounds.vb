@@ -55,15 +55,12 @@ Module Sounds
 
     ''' <summary>
     ''' Starts playback and returns at once (SND_ASYNC). Returns False when PlaySound reports
-    ''' failure or a call error is swallowed, since Res and the function result both default to
-    ''' False.
+    ''' failure or a call error is swallowed, since the function result defaults to False.
     ''' </summary>
     Function PlayThisSound(ByVal FilePath As String) As Boolean
         On Error Resume Next
         Dim flags As Integer = SND_FILENAME Or SND_ASYNC
-        Dim Res As Boolean
-        Res = PlaySound(FilePath, New IntPtr(1), flags)
-        If Res = True Then Return True
+        Return PlaySound(FilePath, New IntPtr(1), flags)
     End Function
     Enum MSoundsMediaSounds
         Chimes
@@ -147,8 +144,7 @@ Module Sounds
     Private Function RegistryRead(ByVal KeyRegPath As String)
         On Error Resume Next
         WSH = CreateObject("WScript.Shell")
-        Dim NoName As Object = WSH.RegRead(KeyRegPath)
-        RegistryRead = NoName
+        RegistryRead = WSH.RegRead(KeyRegPath)
         ' Releases the reference after each read, so the module holds no COM reference between
         ' calls.
         WSH = Nothing
