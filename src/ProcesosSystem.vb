@@ -172,7 +172,6 @@ Module ProcesosSystem
         Dim PInfo As ProcessStartInfo
         Dim PWin As Process
         Dim PWinReader As IO.StreamReader
-        Dim NetSTATResult As String
         Const PName As String = "netstat"
         On Error Resume Next
         PInfo = New ProcessStartInfo(PName, "-O")
@@ -182,10 +181,9 @@ Module ProcesosSystem
         PInfo.RedirectStandardOutput = True
         PWin = Process.Start(PInfo)
         PWinReader = PWin.StandardOutput
-        NetSTATResult = PWinReader.ReadToEnd()
+        NetSTAT = PWinReader.ReadToEnd()
         PWinReader.Close()
         PWin.Dispose()
-        NetSTAT = NetSTATResult
         ' The message box is modal, so the result is not returned until the user dismisses it.
         MsgBox("Finalizado")
     End Function
@@ -298,13 +296,11 @@ Module ProcesosSystem
         GetProcessListByUser = ProcList
     End Function
     Public Function GetColumnProcesses(Optional ByVal StringComputer As String = Punto) As WbemScripting.SWbemObjectSet
-        Dim ProcSet As WbemScripting.SWbemObjectSet
         Static ProcesoService As WbemScripting.SWbemServices
         On Error Resume Next
         ProcesoService = GetObject(WinCV(StringComputer))
-        ProcSet = ProcesoService.ExecQuery(SeleccionWin32Process _
+        GetColumnProcesses = ProcesoService.ExecQuery(SeleccionWin32Process _
             , , Dieziseis, Nothing)
-        GetColumnProcesses = ProcSet
     End Function
     ''' <summary>
     ''' The array is sized by GetProcessCount, which is a separate query, and grows when this one
