@@ -82,10 +82,10 @@ Module ProcesosSystem
     ''' </summary>
     Public Function GetProcessTitleWindow(ByVal ProcessIdWindow As Integer) As String
         Dim ProcessWin As Process
-        Dim ProcessLong As Process()
+        Dim Processes As Process()
         On Error Resume Next
-        ProcessLong = Process.GetProcesses()
-        For Each ProcessWin In ProcessLong
+        Processes = Process.GetProcesses()
+        For Each ProcessWin In Processes
             If ProcessWin.Id = ProcessIdWindow Then
                 GetProcessTitleWindow = ProcessWin.MainWindowTitle
                 Exit Function
@@ -385,10 +385,10 @@ Module ProcesosSystem
     ''' </summary>
     Public Function KillProcessItem(ByVal PrcId As Integer) As Boolean
         Static ProcessWin As Process
-        Dim ProcessLong As Process()
+        Dim Processes As Process()
         On Error Resume Next
-        ProcessLong = Process.GetProcesses()
-        For Each ProcessWin In ProcessLong
+        Processes = Process.GetProcesses()
+        For Each ProcessWin In Processes
             If PrcId = ProcessWin.Id Then
                 ProcessWin.Kill()
                 If Err.Number = Cero Then
