@@ -96,17 +96,17 @@ Module EstructuraHTML
         ' result as the default Color value.
         If Left(CodigoColor, 1) = "#" And Len(CodigoColor) = 7 Then
             Err.Clear()
-            Dim T As String = Right(CodigoColor, Len(CodigoColor) - 1)
-            Dim Texto As String = Left(T, 2)
-            Dim R As Integer = Asc(CharByHex(Texto))
+            Dim Resto As String = Right(CodigoColor, Len(CodigoColor) - 1)
+            Dim Par As String = Left(Resto, 2)
+            Dim R As Integer = Asc(CharByHex(Par))
             ' Right drops the leading "#RR" and Left takes the next two digits; for "#FF8000" the
             ' three pairs read are "FF", "80" and "00".
-            T = Right(CodigoColor, Len(CodigoColor) - 3)
-            Texto = Left(T, 2)
-            Dim G As Integer = Asc(CharByHex(Texto))
-            T = Right(CodigoColor, Len(CodigoColor) - 5)
-            Texto = Left(T, 2)
-            Dim B As Integer = Asc(CharByHex(Texto))
+            Resto = Right(CodigoColor, Len(CodigoColor) - 3)
+            Par = Left(Resto, 2)
+            Dim G As Integer = Asc(CharByHex(Par))
+            Resto = Right(CodigoColor, Len(CodigoColor) - 5)
+            Par = Left(Resto, 2)
+            Dim B As Integer = Asc(CharByHex(Par))
             If Err.Number = 0 Then
                 ' Alpha is fixed at 255, so parsed colours are always opaque.
                 ColorGetByHexadecimal = Color.FromArgb(255, R, G, B)
