@@ -1,4 +1,4 @@
-' Stand-in for the one Visual Basic runtime member that a job needs and that fails under Mono:
+' Stand-in for the one Visual Basic runtime member the program needs and that fails under Mono:
 ' Interaction.Shell cannot start a .bat or .cmd file here (error 53). Same signature, so no call
 ' changes: a batch file runs as Windows runs it, one command line after another, "@echo off" being
 ' batch syntax and no command; anything else goes on to Interaction.Shell unchanged.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The page composer's jobs, each run in the composer that Crear Nueva Pagina opens.
+''' What the page composer does, each tried in the composer that Crear Nueva Pagina opens.
 ''' </summary>
 Public Class ComposerTests
     Inherits Usuario

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The main window's jobs: making, adding, removing, previewing pages and opening folders.
+''' What the main window does: making, adding, removing, previewing pages and opening folders.
 ''' </summary>
 Public Class PrincipalTests
     Inherits Usuario

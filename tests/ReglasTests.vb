@@ -1,5 +1,5 @@
 ''' <summary>
-''' The rules under the jobs: free names for project folders, pages and temporary files, which
+''' The rules beneath the windows: free names for project folders, pages and temporary files, which
 ''' files count as images, and how a stored setting is found.
 ''' </summary>
 Public Class ReglasTests
