@@ -297,7 +297,6 @@ Module MFS
     ''' </summary>
     Public Function FileOpenInTime(FilePath As String, TimeToOpenInMiliseconds As Integer) As Boolean
 
-        Dim Data As String
         Dim FileVBS As String
         Dim VBSText As String
 
@@ -3156,7 +3155,6 @@ Module MFS
 
         Dim ObjFSO As Scripting.FileSystemObject
         Dim ObjFolder As Scripting.Folder
-        Dim ObjFiles As Scripting.File
         Dim Contador As Long
 
         On Error Resume Next
@@ -3174,14 +3172,11 @@ Module MFS
                 Contador = ObjFolder.Files.Count
 
             Else
-                Dim CT As Long
-                CT = Nothing
                 For Each File As Scripting.File In ObjFolder.Files
                     If LCase(FileExtension(File.Path)) = LCase(FilesExtension) Then
-                        CT = CT + 1
+                        Contador = Contador + 1
                     End If
                 Next
-                Contador = CT
             End If
 
         End If
