@@ -420,22 +420,22 @@ Module ProcesosSystem
         Dim DiaGrabado As String
         Dim HoraGrabado As String
         Dim MinutoGrabado As String
-        Dim SegundosGrabado As String
-        Dim LongAno As Long
+        Dim Resto As String
+        Dim LongResto As Long
         On Error Resume Next
         AnoGrabado = Left(OriginalDateCreation, Cuatro)
-        LongAno = Len(OriginalDateCreation) - Cuatro
-        SegundosGrabado = Right(OriginalDateCreation, LongAno)
-        MesGrabado = Left(SegundosGrabado, Dos)
-        LongAno = Len(OriginalDateCreation) - Seis
-        SegundosGrabado = Right(OriginalDateCreation, LongAno)
-        DiaGrabado = Left(SegundosGrabado, Dos)
-        LongAno = Len(OriginalDateCreation) - Ocho
-        SegundosGrabado = Right(OriginalDateCreation, LongAno)
-        HoraGrabado = Left(SegundosGrabado, Dos)
-        LongAno = Len(OriginalDateCreation) - Diez
-        SegundosGrabado = Right(OriginalDateCreation, LongAno)
-        MinutoGrabado = Left(SegundosGrabado, Dos)
+        LongResto = Len(OriginalDateCreation) - Cuatro
+        Resto = Right(OriginalDateCreation, LongResto)
+        MesGrabado = Left(Resto, Dos)
+        LongResto = Len(OriginalDateCreation) - Seis
+        Resto = Right(OriginalDateCreation, LongResto)
+        DiaGrabado = Left(Resto, Dos)
+        LongResto = Len(OriginalDateCreation) - Ocho
+        Resto = Right(OriginalDateCreation, LongResto)
+        HoraGrabado = Left(Resto, Dos)
+        LongResto = Len(OriginalDateCreation) - Diez
+        Resto = Right(OriginalDateCreation, LongResto)
+        MinutoGrabado = Left(Resto, Dos)
         If DateTrueTimeFalse = True Then
             ObtainDateOrTime = DiaGrabado & Barra & MesGrabado & Barra & AnoGrabado
         Else
