@@ -232,85 +232,85 @@ Module DateFunctions
         On Error Resume Next
         TotalSegundos = DateDiff(DateInterval.Second, FechaMenor, FechaMayor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
         If TotalSegundos >= 0 Then
-            Dim m As Long, h As Long, f As String, e As Long, d As Long, s As Long, es As String, hs As String, ms As String
+            Dim m As Long, h As Long, TextoDias As String, RestoHoras As Long, RestoMinutos As Long, RestoSegundos As Long, TextoSegundos As String, TextoHoras As String, TextoMinutos As String
             m = DateDiff(DateInterval.Minute, FechaMenor, FechaMayor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
             h = DateDiff(DateInterval.Hour, FechaMenor, FechaMayor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
             If h >= 24 Then
-                f = CStr(h \ 24)
-                Return "Dias: " & f
+                TextoDias = CStr(h \ 24)
+                Return "Dias: " & TextoDias
             Else
                 If TotalSegundos >= 3600 And TotalSegundos <= 86400 Then
-                    e = h
+                    RestoHoras = h
                     ' Minutes left after whole hours, then seconds left after whole minutes. For
-                    ' 7510 seconds: m = 125 and h = 2, so d = 125 Mod 120 = 5 and s = 7510 Mod
-                    ' 7500 = 10, giving 02:05:10.
-                    d = m Mod (60 * h)
-                    s = TotalSegundos Mod (60 * m)
+                    ' 7510 seconds: m = 125 and h = 2, so RestoMinutos = 125 Mod 120 = 5 and
+                    ' RestoSegundos = 7510 Mod 7500 = 10, giving 02:05:10.
+                    RestoMinutos = m Mod (60 * h)
+                    RestoSegundos = TotalSegundos Mod (60 * m)
 
                 ElseIf TotalSegundos < 3600 And TotalSegundos >= 60 Then
-                    e = 0
-                    d = m
-                    s = TotalSegundos Mod (60 * m)
+                    RestoHoras = 0
+                    RestoMinutos = m
+                    RestoSegundos = TotalSegundos Mod (60 * m)
                 ElseIf TotalSegundos < 60 And TotalSegundos >= 0 Then
-                    e = 0
-                    d = 0
+                    RestoHoras = 0
+                    RestoMinutos = 0
                     ' Seconds are taken directly here because m is 0, and Mod 0 would raise an
                     ' error.
-                    s = TotalSegundos
+                    RestoSegundos = TotalSegundos
                 End If
-                hs = CStr(e)
-                If Len(hs) = 1 Then
-                    hs = "0" & hs
+                TextoHoras = CStr(RestoHoras)
+                If Len(TextoHoras) = 1 Then
+                    TextoHoras = "0" & TextoHoras
                 End If
-                ms = CStr(d)
-                If Len(ms) = 1 Then
-                    ms = "0" & ms
+                TextoMinutos = CStr(RestoMinutos)
+                If Len(TextoMinutos) = 1 Then
+                    TextoMinutos = "0" & TextoMinutos
                 End If
-                es = CStr(s)
-                If Len(es) = 1 Then
-                    es = "0" & es
+                TextoSegundos = CStr(RestoSegundos)
+                If Len(TextoSegundos) = 1 Then
+                    TextoSegundos = "0" & TextoSegundos
                 End If
-                Return "Tiempo: " & hs & ":" & ms & ":" & es
+                Return "Tiempo: " & TextoHoras & ":" & TextoMinutos & ":" & TextoSegundos
             End If
         Else
             ' Swaps the arguments so the same positive arithmetic applies; the sign is added only
             ' to the text.
             TotalSegundos = DateDiff(DateInterval.Second, FechaMayor, FechaMenor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
-            Dim m As Long, h As Long, f As String, e As Long, d As Long, s As Long, es As String, hs As String, ms As String
+            Dim m As Long, h As Long, TextoDias As String, RestoHoras As Long, RestoMinutos As Long, RestoSegundos As Long, TextoSegundos As String, TextoHoras As String, TextoMinutos As String
             m = DateDiff(DateInterval.Minute, FechaMayor, FechaMenor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
             h = DateDiff(DateInterval.Hour, FechaMayor, FechaMenor, FirstDayOfWeek.Monday, FirstWeekOfYear.Jan1)
 
             If h >= 24 Then
-                f = CStr(h \ 24)
-                Return "Dias: -" & f
+                TextoDias = CStr(h \ 24)
+                Return "Dias: -" & TextoDias
             Else
                 If TotalSegundos >= 3600 And TotalSegundos < 86400 Then
-                    e = h
-                    d = m Mod (60 * h)
-                    s = TotalSegundos Mod (60 * m)
+                    RestoHoras = h
+                    RestoMinutos = m Mod (60 * h)
+                    RestoSegundos = TotalSegundos Mod (60 * m)
 
                 ElseIf TotalSegundos < 3600 And TotalSegundos >= 60 Then
-                    e = 0
-                    d = m
-                    s = TotalSegundos Mod (60 * m)
+                    RestoHoras = 0
+                    RestoMinutos = m
+                    RestoSegundos = TotalSegundos Mod (60 * m)
                 ElseIf TotalSegundos < 60 And TotalSegundos >= 0 Then
-                    e = 0
-                    d = 0
-                    s = TotalSegundos
+                    RestoHoras = 0
+                    RestoMinutos = 0
+                    RestoSegundos = TotalSegundos
                 End If
-                hs = CStr(e)
-                If Len(hs) = 1 Then
-                    hs = "0" & hs
+                TextoHoras = CStr(RestoHoras)
+                If Len(TextoHoras) = 1 Then
+                    TextoHoras = "0" & TextoHoras
                 End If
-                ms = CStr(d)
-                If Len(ms) = 1 Then
-                    ms = "0" & ms
+                TextoMinutos = CStr(RestoMinutos)
+                If Len(TextoMinutos) = 1 Then
+                    TextoMinutos = "0" & TextoMinutos
                 End If
-                es = CStr(s)
-                If Len(es) = 1 Then
-                    es = "0" & es
+                TextoSegundos = CStr(RestoSegundos)
+                If Len(TextoSegundos) = 1 Then
+                    TextoSegundos = "0" & TextoSegundos
                 End If
-                Return "Tiempo: -" & hs & ":" & ms & ":" & es
+                Return "Tiempo: -" & TextoHoras & ":" & TextoMinutos & ":" & TextoSegundos
             End If
         End If
     End Function
